@@ -1,6 +1,0 @@
-Namespace WelreLix
-Partial Public Class ComposeMailMessageForm
-    Inherits System.Windows.Forms.Form
-
-End Class
-End Namespace
