@@ -27,6 +27,18 @@ namespace ComponentSpace.Ftp
 		private ManualResetEvent abortEvent;
 
 		/// <summary>
+		/// Constructs a fail safe transfer object for the given server and account.
+		/// </summary>
+		public FailSafeTransfer(string serverAddress, int port, string userName, string password)
+		{
+			this.serverAddress = serverAddress;
+			this.port = port;
+			this.userName = userName;
+			this.password = password;
+			abortEvent = new ManualResetEvent(false);
+		}
+
+		/// <summary>
 		/// Gets or sets the object used to marshal the event handler calls.
 		/// </summary>
 		public ISynchronizeInvoke SynchronizingObject
