@@ -94,9 +94,67 @@ namespace MiroRex.Collections
             }
         }
 
+        /// <summary>
+        /// Removes the first node on the path that the comparer finds equal to node, as Contains
+        /// finds it; a node with two children is replaced by the smallest node on its right.
+        /// </summary>
         public virtual void Remove(BinaryNode node)
         {
+            BinaryNode parent = null;
+            BinaryNode current = _root;
 
+            while(current != null && _comparer.Compare(node, current) != 0)
+            {
+                parent = current;
+                current = _comparer.Compare(node, current) < 0 ? current.Left : current.Right;
+            }
+
+            if(current == null)
+            {
+                return; // node does not exist
+            }
+
+            BinaryNode replacement;
+
+            if(current.Left == null)
+            {
+                replacement = current.Right;
+            }
+            else if(current.Right == null)
+            {
+                replacement = current.Left;
+            }
+            else
+            {
+                BinaryNode replacementParent = current;
+                replacement = current.Right;
+
+                while(replacement.Left != null)
+                {
+                    replacementParent = replacement;
+                    replacement = replacement.Left;
+                }
+
+                if(replacementParent != current)
+                {
+                    replacementParent.Left = replacement.Right;
+                    replacement.Right = current.Right;
+                }
+                replacement.Left = current.Left;
+            }
+
+            if(parent == null)
+            {
+                _root = replacement;
+            }
+            else if(parent.Left == current)
+            {
+                parent.Left = replacement;
+            }
+            else
+            {
+                parent.Right = replacement;
+            }
         }
 
         public virtual void TraverseInOrder()

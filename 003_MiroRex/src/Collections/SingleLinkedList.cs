@@ -474,7 +474,7 @@ namespace MiroRex.Collections
 
         public virtual int IndexOf(object element, int start)
         {
-            return IndexOf(element, start, _size);
+            return IndexOf(element, start, _size - start);
         }
 
         public virtual int IndexOf(object element, int start, int count)

@@ -10,6 +10,7 @@ namespace MiroRex.Mail {
 	/// </summary>
 	[Serializable()]
 	public sealed class ConnectionArgs : IConnectionArgs, IEnumerable {
+		[NonSerialized()]
 		private Log log;
 		private SmtpServerCollection smtpServers; 
 		private string logFileName; 
@@ -97,6 +98,8 @@ namespace MiroRex.Mail {
 		/// </summary>
 		Log IConnectionArgs.Logger {
 			get { 
+				// The log is not serialized; a copy rebuilds it from the file name.
+				if (log == null && logFileName != string.Empty) log = new Log(logFileName);
 				return log;
 			} 
 		}

@@ -94,7 +94,7 @@ namespace MiroRex.Mail
 
             // Add MIME encoding
 			builder.AppendFormat("MIME-Version: 1.0{0}", CrLf);
-			builder.AppendFormat("Content-Type: multipart/mixed; boundary=\"{0}\"{1}", boundary, CrLf);
+			builder.AppendFormat("Content-Type: multipart/mixed; boundary=\"{0}\"{1}{1}", boundary, CrLf);
 			builder.AppendFormat("This is a multi-part message in MIME format.{0}{1}", CrLf, CrLf);
 
 			// Add the body

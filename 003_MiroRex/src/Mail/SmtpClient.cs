@@ -676,7 +676,7 @@ namespace MiroRex.Mail
             ///
             /// Send all mail messages.
             ///
-            foreach ( EmailMessage email in emailMessages )
+            foreach ( IEmailMessage email in emailMessages )
             {
                emailMessage = email;
                smtpSender.SendMessage ( emailMessage );

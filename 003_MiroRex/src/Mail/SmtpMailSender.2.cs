@@ -147,16 +147,15 @@ namespace MiroRex.Mail
 
 			if (connectionArgs.InitialMultilineResponse)
 			{
-				do
+				while (!IsMultilineEndMessage(smtpResponse))
 				{
 					smtpResponse		= smtpConnection.Receive();
 
-					if (ParseSmtpResponse(smtpResponse) != ((ISmtpClientProtocol)this).ActionOK)
+					if (ParseSmtpResponse(smtpResponse) != ((ISmtpClientProtocol)this).ServiceReady)
 					{
 						throw new SmtpClientException(smtpResponse);
 					}
 				}
-				while (!IsMultilineEndMessage(smtpResponse));
 			}
 		}
 
@@ -176,7 +175,7 @@ namespace MiroRex.Mail
 
 			if (ParseSmtpResponse(smtpResponse) == ((ISmtpClientProtocol)this).ActionOK)
 			{
-				do
+				while (!IsMultilineEndMessage(smtpResponse))
 				{
 					smtpResponse		= smtpConnection.Receive();
 
@@ -185,7 +184,6 @@ namespace MiroRex.Mail
 						throw new SmtpClientException(smtpResponse);
 					}
 				}
-				while (!IsMultilineEndMessage(smtpResponse));
 			}
 			else
 			{
@@ -289,7 +287,7 @@ namespace MiroRex.Mail
 				throw new SmtpClientException(smtpResponse);
 			}
 
-			smtpConnection.Send(MimeMessage.GenerateMimeMessage(emailMessage));
+			smtpConnection.Send(MimeMessage.GenerateMimeMessage(emailMessage).Replace(CrLf + Dot, CrLf + Dot + Dot));
 			smtpConnection.Send(CrLf + Dot + CrLf);
 
 			smtpResponse				= smtpConnection.Receive();
@@ -344,7 +342,14 @@ namespace MiroRex.Mail
 		{
 			if (smtpConnection != null && smtpConnection.Connected)
 			{
-				((ISmtpClientProtocol)this).Quit();
+				try
+				{
+					((ISmtpClientProtocol)this).Quit();
+				}
+				catch (Exception)
+				{
+					// The session ends either way; an error here would hide the one that ended it.
+				}
 				
 				if (connectionArgs.Logger != null)
 				{
@@ -388,7 +393,7 @@ namespace MiroRex.Mail
 				((ISmtpClientProtocol)this).Ehlo();
 			}
 
-			if (this.connectionArgs.UserName != string.Empty && 
+			if (this.connectionArgs.ExtendedMode && this.connectionArgs.UserName != string.Empty && 
 				this.connectionArgs.Password != string.Empty)
 			{
 				((ISmtpClientProtocol)this).Auth();

@@ -105,7 +105,7 @@ namespace MiroRex.Mail
 			}
 			set
 			{
-				IOBase.CheckForNull(password);
+				IOBase.CheckForNull(value);
 				
 				password				= value;
 			}
