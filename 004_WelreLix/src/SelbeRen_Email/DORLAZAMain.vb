@@ -42,13 +42,13 @@ Public Class DORLAZAMain
         Dim bmpLogo3 As System.Drawing.Bitmap
         Select Case strAcct
             Case "1111111111"
-                bmpLogo3 = New System.Drawing.Bitmap(Application.StartupPath & "\Pics\MasterLogo.jpg")
+                bmpLogo3 = New System.Drawing.Bitmap(System.IO.File.OpenRead(Application.StartupPath & "\Pics\MasterLogo.jpg"))
                 PictureBox1.Image = bmpLogo3
             Case "8002557787"
-                bmpLogo2 = New System.Drawing.Bitmap(Application.StartupPath & "\Pics\HomeLogo.gif")
+                bmpLogo2 = New System.Drawing.Bitmap(System.IO.File.OpenRead(Application.StartupPath & "\Pics\HomeLogo.gif"))
                 PictureBox1.Image = bmpLogo2
             Case Else
-                bmpLogo = New System.Drawing.Bitmap(Application.StartupPath & "\Pics\MasterLogo.jpg")
+                bmpLogo = New System.Drawing.Bitmap(System.IO.File.OpenRead(Application.StartupPath & "\Pics\MasterLogo.jpg"))
                 PictureBox1.Image = bmpLogo
         End Select
 

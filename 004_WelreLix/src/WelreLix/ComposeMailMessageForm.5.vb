@@ -520,7 +520,7 @@ Partial Public Class ComposeMailMessageForm
         Try
             Dim intRow As Integer
             For intRow = 0 To lstExternal.Items.Count - 1
-                Dim clientSmtp As SmtpClient = New SmtpClient("smtp.mailhost.example", 25)
+                Dim clientSmtp As SmtpClient = New SmtpClient(My.Settings.SmtpServer, My.Settings.SmtpPort)
                 Dim strContent As String = Nothing
 
                 Dim strTextHeader As String = "This Email is Generated from SelbeRen Software. " + _
@@ -543,7 +543,7 @@ Partial Public Class ComposeMailMessageForm
                 For intCounter2 = 0 To lstFiles.Items.Count - 1
                     Dim objFileInfo As IO.FileInfo = New IO.FileInfo(alStoreFiles.Item(intCounter2))
                     Dim objFSize As Long = (objFileInfo.Length / (1000))
-                    strContent = strContent + "Attachment:  " + CStr(intCounter2 + 1) + ": <A href=" + Chr(34) + "http://203.0.113.10/PendingUploads/" + objFileInfo.Name + Chr(34) + ">" + objFileInfo.Name + "</A><br>"
+                    strContent = strContent + "Attachment:  " + CStr(intCounter2 + 1) + ": <A href=" + Chr(34) + "http://" + My.Settings.FileServer + "/PendingUploads/" + objFileInfo.Name + Chr(34) + ">" + objFileInfo.Name + "</A><br>"
                 Next
                 clientSmtp.Subject = Trim(txtSubject.Text)
                 clientSmtp.FromAddress = "DoNotReply@mailhost.example"

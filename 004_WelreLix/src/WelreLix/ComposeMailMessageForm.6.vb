@@ -318,7 +318,7 @@ Partial Public Class ComposeMailMessageForm
             Dim strPath As String
             Dim request As New System.Net.WebClient
             ' The name is escaped for the URL, so "My File.txt" is requested as "My%20File.txt".
-            strPath = "http://203.0.113.10/PendingUploads/" & Uri.EscapeDataString(Trim(strSelectedFile))
+            strPath = "http://" & My.Settings.FileServer & "/PendingUploads/" & Uri.EscapeDataString(Trim(strSelectedFile))
             ' Runs on a worker thread. The target path is the one chosen in the dialog before the
             ' thread started.
             request.DownloadFile(Trim(strPath), Trim(SaveFileDialog1.FileNames(0)))
@@ -547,7 +547,7 @@ Partial Public Class ComposeMailMessageForm
         ' the mode 2 branch with an empty Folders object.
         Dim intCount As Integer = tvFolders.GetNodeCount(False) - 1
         If intCount < 1 Then
-            Dim intRedirect As Integer = _
+            Dim intRedirect As DataSet = _
             wsDORLAZA.UpdateFolders("SERVICE_KEY_PLACEHOLDER", strAcct, strUser, udFolders, 2)
         Else
             'add parent to database
@@ -557,7 +557,7 @@ Partial Public Class ComposeMailMessageForm
                     udFolders.intLocation = 0
                     udFolders.strParentFolder = tvFolders.Nodes(j).Text
                     udFolders.strFolderName = tvFolders.Nodes(j).Text
-                    Dim intRedirect As Integer
+                    Dim intRedirect As DataSet
                     ' The first root goes with mode 0 and every later root with mode 1, so the
                     ' order of the roots decides which one is sent with 0.
                     If j = 0 Then
@@ -579,7 +579,7 @@ Partial Public Class ComposeMailMessageForm
                         udFolders.intLocation = 1
                         udFolders.strParentFolder = tvFolders.Nodes(j).FirstNode.Parent.Text
                         udFolders.strFolderName = tvFolders.Nodes(j).FirstNode.Text
-                        Dim intRedirect As Integer = wsDORLAZA.UpdateFolders("SERVICE_KEY_PLACEHOLDER", strAcct, strUser, udFolders, 1)
+                        Dim intRedirect As DataSet = wsDORLAZA.UpdateFolders("SERVICE_KEY_PLACEHOLDER", strAcct, strUser, udFolders, 1)
 
                     End If
                 Catch

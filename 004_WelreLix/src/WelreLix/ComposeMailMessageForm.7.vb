@@ -106,7 +106,7 @@ Partial Public Class ComposeMailMessageForm
             Me.Opacity = 100
             ' The sound is looked up under a Sounds folder beside the running program. The path
             ' changes with the install location.
-            Player1.URL = Application.StartupPath & "\Sounds\NewMail.wmv"
+            Player1.URL = System.Windows.Forms.Application.StartupPath & "\Sounds\NewMail.wmv"
             Player1.Ctlcontrols.play()
         End If
         strTerror = wsDORLAZA.RetrieveTerrorAlert("SERVICE_KEY_PLACEHOLDER")

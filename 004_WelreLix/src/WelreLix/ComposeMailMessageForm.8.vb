@@ -3,12 +3,6 @@ Partial Public Class ComposeMailMessageForm
     Inherits System.Windows.Forms.Form
 
 
-    Private Declare Function SendMessageLong Lib "user32" Alias "SendMessageA" (ByVal hWnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Long
-
-    ''' <summary>
-    ''' Win32 message that asks an edit control for the character nearest a client point.
-    ''' </summary>
-    Private Const EM_CHARFROMPOS = &HD7
 
     ''' <summary>
     ''' Applies size, colour and the stored bold, italic and underline flags to one section: 1 is

@@ -358,7 +358,7 @@ Namespace WelreLix
             Try
                 ' Connect to the FTP server.
                 If theFtpClient.Connected <> True Then
-                    theFtpClient.BeginConnect("203.0.113.10", 21, "ftpuser", "FTP_PASSWORD")
+                    theFtpClient.BeginConnect(My.Settings.FtpServer, My.Settings.FtpPort, "ftpuser", "FTP_PASSWORD")
                     Exit Sub
                 End If
             Catch ex As Exception
@@ -430,10 +430,10 @@ Namespace WelreLix
 
         Private Sub Connect()
             ' Connect to the FTP server.
-            Dim intPort As Integer = 21
+            Dim intPort As Integer = My.Settings.FtpPort
             AddHandler theFtpClient.ConnectCompleted, AddressOf OnConnectCompleted
             Me.Text = "Connecting to SelbeRen"
-            theFtpClient.BeginConnect("203.0.113.10", intPort, "ftpuser", "FTP_PASSWORD")
+            theFtpClient.BeginConnect(My.Settings.FtpServer, intPort, "ftpuser", "FTP_PASSWORD")
         End Sub
         Private Sub OnConnectCompleted(ByVal sender As Object, ByVal e As ComponentSpace.Ftp.FtpOperationCompletedEventArgs)
             Try
