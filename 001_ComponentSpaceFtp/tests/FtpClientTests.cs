@@ -151,8 +151,13 @@ namespace ComponentSpace.Ftp.Tests
 				Assert.Equal("connect True", events.Last());
 
 				events.Clear();
+				// the first buffer holds the transfer (on its own thread) until the busy client has refused a second one
+				ManualResetEvent moving = new ManualResetEvent(false), refused = new ManualResetEvent(false);
+				client.FtpDataConnection.DataTransferred += (s, e) => { moving.Set(); refused.WaitOne(10000); };
 				client.RemoteFile.BeginUpload(local, "PendingUploads\\u.bin");
+				Assert.True(moving.WaitOne(10000));
 				Assert.Throws<FtpException>(() => client.RemoteFile.BeginDownload("PendingUploads\\u.bin", copy));
+				refused.Set();
 				Wait(done);
 				Assert.Null(failure);
 				Assert.Equal("upload True", events.Last());

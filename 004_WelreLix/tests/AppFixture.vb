@@ -55,6 +55,9 @@ Public Class AppFixture
         FtpRoot = Path.Combine(Path.GetTempPath(), "app-tests-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Path.Combine(FtpRoot, "PendingUploads"))
         Directory.CreateDirectory(Path.Combine(FtpRoot, "debug"))
+        ' Mono's file dialogs open in the last folder they saw (~/.mono/mwf_config), else on the desktop; a folder gone since
+        ' (a test's temporary one) and no desktop folder make them stop on a "does not exist" box before they show.
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
         For Each name As String In New String() {"Pics", "Sounds", "PendingUploads", "Update"}
             Dim target As String = Path.Combine(Application.StartupPath, name)
             If Not Directory.Exists(target) Then

@@ -155,15 +155,15 @@ Public Class DORLAZAMain
             frmNewMail.strUser = Me.strUser.ToLower()
             frmNewMail.txtFrom.Text = Me.strUser.ToLower()
             frmNewMail.frmPassed = Me
+            frmNewMail.strPassword = Me.strPassword
+            frmNewMail.frmStatus = Me.frmStatus
+            frmNewMail.strIDCompany = Me.strCompanyID
             frmNewMail.Show()
             Me.mnuCompose.Enabled = True
-            frmNewMail.strPassword = Me.strPassword
             ptMail.X = frmNewMail.Location.X + 13
             ptMail.Y = frmNewMail.Location.Y + 33
             Me.frmStatus.Location = ptMail
             Me.frmStatus.BringToFront()
-            frmNewMail.frmStatus = Me.frmStatus
-            frmNewMail.strIDCompany = Me.strCompanyID
             Me.Enabled = False
             Me.Hide()
         End If
@@ -336,7 +336,10 @@ Public Class DORLAZAMain
             If String.Compare(Trim(NewPassword), Trim(ConfirmPassword)) = 0 Then
 
                 Mail = New wsEmail.DORLAZAWebService
-                Mail.ChangePassword("YOUR_SERVICE_KEY", Me.strAcct, Me.strUser, Me.strPassword, ConfirmPassword)
+                If Mail.ChangePassword("YOUR_SERVICE_KEY", Me.strAcct, Me.strUser, Me.strPassword, ConfirmPassword) = True Then
+                    Me.strPassword = ConfirmPassword
+                    CObj(Me.frmStatus).strPassword = ConfirmPassword
+                End If
                 MessageBox.Show("Your Password has been changed.", "SelbeRen Program Message", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
                 MessageBox.Show("Passwords do not match!!!", "SelbeRen Program Message", MessageBoxButtons.OK, MessageBoxIcon.Information)

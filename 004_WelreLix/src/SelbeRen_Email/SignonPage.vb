@@ -167,7 +167,7 @@ Public Class SignonPage
                 End If
             End If
             If intCtr > 0 Then
-                blnSuccess = SaveTextToFile(strDataName, Application.StartupPath & "\" & "atvdata.dll")
+                blnSuccess = SaveTextToFile(strDataName, Application.StartupPath & "\" & "DORLAZAData.dll")
                 If blnSuccess = True Then
                 Else
                     MessageBox.Show("Unable to Save Information....", "SelbeRen Program Message", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -189,8 +189,9 @@ Public Class SignonPage
             frmStatus.strVersion = lblVersion.Text
             frmStatus.strAcct = strAcct
             frmStatus.strUser = strUser
-            frmStatus.Show()
+            frmStatus.strPassword = strPassword
             frmDORLAZA.frmStatus = frmStatus
+            frmStatus.Show()
 
         Else
             MessageBox.Show("Invalid Credentials.  Unable to Log you on at this time...", "SelbeRen Error", MessageBoxButtons.OK, MessageBoxIcon.Error)

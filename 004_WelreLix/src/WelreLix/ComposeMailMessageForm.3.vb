@@ -14,7 +14,7 @@ Partial Public Class ComposeMailMessageForm
         MyBase.New()
         intFirstLoad = 0
         ' One SMTP client is made for each form instance.
-        mySMTPs = New MiroRex.Mail.SmtpClient()
+        mySMTPs = New MiroRex.Mail.SmtpClient(My.Settings.SmtpServer, My.Settings.SmtpPort)
         ' Bold, italic, underline, read-once, time and font size fields come in A, B and C sets,
         ' one per message section; another section would need a full set of its own.
         intItalicA = 0

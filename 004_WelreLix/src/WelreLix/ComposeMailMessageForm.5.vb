@@ -10,6 +10,7 @@ Partial Public Class ComposeMailMessageForm
     Private Sub ComposeMailMessageForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         If intFirstLoad = 0 Then
             intFirstLoad = 1
+            RetrieveFolders()
             Dim i As Integer
             For i = 1 To 120
                 cbTimer.Items.Add(i & " - Seconds")
@@ -199,7 +200,6 @@ Partial Public Class ComposeMailMessageForm
                     cbUsers.SelectedIndex = 0
 
 
-                    txtHeaderB.Text = txtHeaderB.Text + str
                     str = strMessageC
                     str = Trim(str)
                     txtHeaderC.Text = str
@@ -228,6 +228,7 @@ Partial Public Class ComposeMailMessageForm
         Catch
 
         End Try
+        UpdateFolders()
 
 
     End Sub

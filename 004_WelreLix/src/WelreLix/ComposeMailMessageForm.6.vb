@@ -319,8 +319,7 @@ Partial Public Class ComposeMailMessageForm
             Dim request As New System.Net.WebClient
             ' The name is escaped for the URL, so "My File.txt" is requested as "My%20File.txt".
             strPath = "http://" & My.Settings.FileServer & "/PendingUploads/" & Uri.EscapeDataString(Trim(strSelectedFile))
-            ' Runs on a worker thread. The target path is the one chosen in the dialog before the
-            ' thread started.
+            ' The target path is the one chosen in the dialog.
             request.DownloadFile(Trim(strPath), Trim(SaveFileDialog1.FileNames(0)))
             MessageBox.Show(strSelectedFile & " has been downloaded successfully to:  " & SaveFileDialog1.FileNames(0), "SelbeRen Program Message", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
@@ -338,11 +337,10 @@ Partial Public Class ComposeMailMessageForm
             SaveFileDialog1.FileName = lstFiles.Items(lstFiles.SelectedIndex)
             intResponse = SaveFileDialog1.ShowDialog()
             If intResponse = Windows.Forms.DialogResult.OK Then
-                ' strSelectedFile must be set before the thread starts, because DownloadFile reads
-                ' it rather than taking an argument.
+                ' strSelectedFile must be set before DownloadFile runs, because it reads it rather
+                ' than taking an argument. It runs here: Mono shows no message box from a worker thread.
                 strSelectedFile = Trim(lstFiles.Items(lstFiles.SelectedIndex))
-                Dim thdDownload As New Threading.Thread(AddressOf DownloadFile)
-                thdDownload.Start()
+                DownloadFile()
             End If
             If intViewOnce = 1 Then
                 lstFiles.Items.RemoveAt(lstFiles.SelectedIndex)
@@ -508,7 +506,7 @@ Partial Public Class ComposeMailMessageForm
         End Try
     End Sub
 
-    Private Sub btnRemoveFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnRemoveFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveFolder.Click
         Try
             If tvFolders.SelectedNode.IsSelected = True Then
                 ' A folder with any descendants cannot be removed here.
@@ -543,10 +541,10 @@ Partial Public Class ComposeMailMessageForm
     Function UpdateFolders() As Integer
         Dim wsDORLAZA As New wsEmail.DORLAZAWebService
         Dim udFolders As New wsEmail.Folders
-        ' intCount is the last root index, not the root count. A tree with zero or one root takes
-        ' the mode 2 branch with an empty Folders object.
+        ' intCount is the last root index, not the root count. A tree with no root takes the mode 2
+        ' branch with an empty Folders object.
         Dim intCount As Integer = tvFolders.GetNodeCount(False) - 1
-        If intCount < 1 Then
+        If intCount < 0 Then
             Dim intRedirect As DataSet = _
             wsDORLAZA.UpdateFolders("SERVICE_KEY_PLACEHOLDER", strAcct, strUser, udFolders, 2)
         Else

@@ -141,9 +141,9 @@ Partial Public Class ComposeMailMessageForm
                 ' KB and 2500 bytes also shows as 2 KB.
                 intFsize = CLng(objInfo.Length / 1000)
 
-                ' With no backslash, LastIndexOf gives -1, so the start index is 0 and the whole
-                ' string is kept.
-                strOrgFName = OFDAttach.FileNames(i).ToString.Substring(OFDAttach.FileNames(i).ToString.LastIndexOf("\") + 1)
+                ' With no backslash or slash, LastIndexOfAny gives -1, so the start index is 0 and
+                ' the whole string is kept.
+                strOrgFName = OFDAttach.FileNames(i).ToString.Substring(OFDAttach.FileNames(i).ToString.LastIndexOfAny("\/".ToCharArray()) + 1)
 
                 ' Names are cut or padded to exactly 40 characters so the size text always starts
                 ' at the same column. A 45-character name loses its last 5 characters.
@@ -530,7 +530,7 @@ Partial Public Class ComposeMailMessageForm
 
     End Sub
 
-    Private Sub txtManual_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtManual_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtManual.Leave
 
         ' Text left in the box is added through the Add button's handler and then cleared, so it
         ' is not added twice.
@@ -541,7 +541,7 @@ Partial Public Class ComposeMailMessageForm
 
     End Sub
 
-    Private Sub txtManual_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtManual_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtManual.TextChanged
 
         Dim x, intFound As Integer
         intFound = 0
@@ -557,7 +557,7 @@ Partial Public Class ComposeMailMessageForm
 
     End Sub
 
-    Private Sub txtCC_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtCC_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCC.Leave
 
         Dim blnValidEmail As Boolean
 
@@ -585,6 +585,11 @@ Partial Public Class ComposeMailMessageForm
 
         End If
 
+    End Sub
+
+    Private Sub lstExternal_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstExternal.DoubleClick
+        ' Label21 under the list: "Double Click on Recipient to Remove From List".
+        If lstExternal.SelectedIndex >= 0 Then lstExternal.Items.RemoveAt(lstExternal.SelectedIndex)
     End Sub
 
     ' Description: Notification handling method.

@@ -39,7 +39,7 @@ Public Class HandleEvents
         Dim i As Integer
         Dim j As Integer
         ' Counts the periods already in the box so that a second one can be refused below.
-        For i = 0 To sender.text.Length
+        For i = 0 To sender.text.Length - 1
             If sender.text.substring(i, 1) = "." Then
                 j = j + 1
             End If

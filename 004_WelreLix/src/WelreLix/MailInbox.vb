@@ -50,6 +50,9 @@ Public Class MailInbox
 
         If intType = 0 Then
             ds = (wsemail.RetrieveMail("YOUR_SERVICE_KEY", strAcct, strUser, 0))
+            For y = ds.Tables(0).Rows.Count - 1 To 0 Step -1
+                If ds.Tables(0).Rows(y)(4) > 1 Then ds.Tables(0).Rows.RemoveAt(y)
+            Next
             DataGrid1.DataSource = ds
             DataGrid1.DataMember = "GetMail"
 
@@ -103,7 +106,7 @@ Public Class MailInbox
 
             Next
             For n = 0 To arlPublicView.Count - 1
-                For i = 0 To lstFrom.Items.Count - 2
+                For i = 0 To lstFrom.Items.Count - 1
                     test = arlPublicView.Item(n)
                     Permission = DataGrid1.Item(i, 0)
                     If DataGrid1.Item(i, 0) = arlPublicView.Item(n) Then
@@ -116,6 +119,9 @@ Public Class MailInbox
             End If
         ElseIf intType = 1 Then
             ds = (wsemail.RetrieveUnread("YOUR_SERVICE_KEY", strAcct, strUser, 0))
+            For y = ds.Tables(0).Rows.Count - 1 To 0 Step -1
+                If ds.Tables(0).Rows(y)(4) > 1 Then ds.Tables(0).Rows.RemoveAt(y)
+            Next
             DataGrid1.DataSource = ds
             DataGrid1.DataMember = "Unread"
 
@@ -513,7 +519,7 @@ Public Class MailInbox
         readEmail.strReceived = DataGrid1.Item(intIndex, 7)
         readEmail.intMsgID = DataGrid1.Item(intIndex, 0)
         readEmail.intFormNumber = intFormNumber
-        readEmail.strCompanyID = strCompanyID
+        readEmail.strIDCompany = strCompanyID
         readEmail.strMsgID = DataGrid1.Item(intIndex, 0)
         readEmail.strMessageA = DataGrid1.Item(intIndex, 9)
         readEmail.strMessageB = DataGrid1.Item(intIndex, 10)

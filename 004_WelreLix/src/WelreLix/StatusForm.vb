@@ -251,7 +251,7 @@ Namespace WelreLix
             Dim arrUploadFiles() As String
             Dim intQty As Integer
             Try
-                arrUploadFiles = Directory.GetFiles(Application.StartupPath & "\pendinguploads\")
+                arrUploadFiles = Directory.GetFiles(Application.StartupPath & "\PendingUploads\")
                 intQty = arrUploadFiles.Length
                 lblOutbox.Text = intQty
             Catch
@@ -368,11 +368,11 @@ Namespace WelreLix
             Select Case intTransfer
                 Case 0
                     If intUploadAttachments > 0 Then
-                        Dim arrFiles() As String = Directory.GetFiles(Application.StartupPath & "\pendinguploads\")
+                        Dim arrFiles() As String = Directory.GetFiles(Application.StartupPath & "\PendingUploads\")
                         Dim strListValue As String = alPendingUploads.Item(0).ToString
                         Dim strList As String = strListValue.Substring(10, 10)
                         Try
-                            theFtpClient.RemoteFile.BeginUpload(arrFiles(0), "PendingUploads\" & (arrFiles(0)).ToString.Substring((arrFiles(0)).LastIndexOf("\") + 1))
+                            theFtpClient.RemoteFile.BeginUpload(arrFiles(0), "PendingUploads\" & (arrFiles(0)).ToString.Substring((arrFiles(0)).LastIndexOfAny("\/".ToCharArray()) + 1))
                         Catch ex As Exception
                             MessageBox.Show("Unable to Connect to SelbeRen Servers.  Please make sure your firewall is configured to allow this program to connect via FTP (Port 21)." & System.Environment.NewLine & ex.Message, _
                             "VB Test FTP", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -431,7 +431,6 @@ Namespace WelreLix
         Private Sub Connect()
             ' Connect to the FTP server.
             Dim intPort As Integer = My.Settings.FtpPort
-            AddHandler theFtpClient.ConnectCompleted, AddressOf OnConnectCompleted
             Me.Text = "Connecting to SelbeRen"
             theFtpClient.BeginConnect(My.Settings.FtpServer, intPort, "ftpuser", "FTP_PASSWORD")
         End Sub
@@ -445,9 +444,9 @@ Namespace WelreLix
             Dim strPathName As String
             Try
                 If intUploadAttachments > 0 Then
-                    Dim arrFiles() As String = Directory.GetFiles(Application.StartupPath & "\pendinguploads\")
+                    Dim arrFiles() As String = Directory.GetFiles(Application.StartupPath & "\PendingUploads\")
                     strListValue = alPendingUploads.Item(0).ToString.Substring(10, 10)
-                    strPathName = (arrFiles(0)).ToString.Substring((arrFiles(0)).LastIndexOf("\") + 1)
+                    strPathName = (arrFiles(0)).ToString.Substring((arrFiles(0)).LastIndexOfAny("\/".ToCharArray()) + 1)
                     theFtpClient.RemoteFile.BeginUpload(arrFiles(0), "PendingUploads\" & strPathName)
                 End If
             Catch ex As Exception
@@ -529,9 +528,9 @@ Namespace WelreLix
             Dim strFileName As String
             Dim ts As wsEmail.DORLAZAWebService
             Dim arrUploadFiles() As String
-            arrUploadFiles = Directory.GetFiles(Application.StartupPath & "\pendinguploads\")
+            arrUploadFiles = Directory.GetFiles(Application.StartupPath & "\PendingUploads\")
             If alPendingUploads.Count > 0 Then
-                theFtpClient.RemoteFile.BeginUpload(alPendingUploads.Item(0).ToString.Substring(20), "PendingUploads\" & alPendingUploads.Item(0).ToString.Substring((alPendingUploads.Item(0)).LastIndexOf("\") + 1))
+                theFtpClient.RemoteFile.BeginUpload(alPendingUploads.Item(0).ToString.Substring(20), "PendingUploads\" & alPendingUploads.Item(0).ToString.Substring((alPendingUploads.Item(0)).LastIndexOfAny("\/".ToCharArray()) + 1))
                 alPendingUploads.RemoveAt(0)
             End If
             If alPendingUploads.Count = 0 Then
@@ -540,7 +539,7 @@ Namespace WelreLix
                         intdoonce = 1
                         intUploadAttachments = 0
 
-                        strFileName = arrUploadFiles(0).ToString.Substring((arrUploadFiles(0).ToString.LastIndexOf("\")) + 1)
+                        strFileName = arrUploadFiles(0).ToString.Substring((arrUploadFiles(0).ToString.LastIndexOfAny("\/".ToCharArray())) + 1)
                         strFileName = strFileName.Substring(0, strFileName.LastIndexOf("."))
                         ts = New wsEmail.DORLAZAWebService
                         ts.UpdateFileStatus(("WEB_SERVICE_KEY"), strFileName, 0, 1, 0)
@@ -596,7 +595,7 @@ Namespace WelreLix
                     intUpdate = 2
                 End If
                 If intUpdate = 1 Then
-                    Process.Start(Application.StartupPath & "\update\debug.exe")
+                    Process.Start(Application.StartupPath & "\Update\debug.exe")
                     End
                 End If
                 If alPendingDownloads.Count > 0 Then
@@ -721,7 +720,7 @@ Namespace WelreLix
                 Dim arrUploadFiles() As String
                 Dim intQty As Integer
                 Dim strTempFile As String
-                arrUploadFiles = Directory.GetFiles(Application.StartupPath & "\pendinguploads\")
+                arrUploadFiles = Directory.GetFiles(Application.StartupPath & "\PendingUploads\")
                 intQty = arrUploadFiles.Length
                 If intQty > 0 Then
                     lblOutbox.Text = intQty
@@ -845,10 +844,10 @@ Namespace WelreLix
                 Me.Location = windowPos
                 Me.BringToFront()
                 s.frmStatus = Me
-                s.Show()
                 s.strPassword = strPassword
-                s.frmStatus = Me
                 s.strIDCompany = strIDCompany
+                s.Show()
+                s.frmStatus = Me
             End If
         End Sub
 

@@ -9,6 +9,8 @@ Namespace WelreLix
 Class ThreadExceptionHandler
 
     Public Sub Application_ThreadException(ByVal sender As Object, ByVal e As ThreadExceptionEventArgs)
+        ' As in that sample: the dialog below shows the exception, and Abort exits the program.
+        If ShowThreadExceptionDialog(e.Exception) = DialogResult.Abort Then Application.Exit()
     End Sub
 
 
