@@ -82,6 +82,8 @@ Public Class AppFixture
         SetSetting("WelreLix_wsEmail_GetCustomer", Url & "DORLAZAWebService.asmx")
         SetSetting("FileServer", New Uri(Url).Authority)
         WebRequest.DefaultWebProxy = New WebProxy(Url)
+        ' The program's windows wait for the other test projects' hosts (one display): none covers a window they read.
+        WaitAlone()
     End Sub
 
     Public Sub SetSetting(ByVal name As String, ByVal value As Object)
