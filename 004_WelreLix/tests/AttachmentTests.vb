@@ -23,9 +23,7 @@ Public Class AttachmentTests
         Dim main As DORLAZAMain = SignOn("admin", "admin1")
         Dim c As ComposeMailMessageForm = Nothing
         Try
-            Part(main, "mnuCompose").PerformClick()
-            c = Newest(Of ComposeMailMessageForm)()
-            Activate(c)
+            c = OpenCompose(main, "mnuCompose")
             Modal(Sub() Run(c, "btnAttach_Click"), "", String.Join(" ", files.Select(Function(f) """" & f & """")))
             Dim names As List(Of String) = Lines(Part(c, "lstFiles")).Select(Function(x) x.Substring(0, 40).Trim()).ToList()
             Part(c, "cbUsers").SelectedIndex = 1

@@ -24,9 +24,7 @@ Public Class ComposeTests
         Dim main As DORLAZAMain = SignOn("admin", "admin1")
         Dim c As ComposeMailMessageForm = Nothing
         Try
-            Part(main, "mnuCompose").PerformClick()
-            c = Newest(Of ComposeMailMessageForm)()
-            Activate(c)
+            c = OpenCompose(main, "mnuCompose")
             Assert.Equal({"admin      (Ada Admin)", "bob        (Bob Standard)"}, Lines(Part(c, "cbUsers")))
             Part(c, "btnAdd").PerformClick()
             Assert.Equal({"admin      (EXTC.admin.SelbeRen)"}, Lines(Part(c, "lstSendTo")))
@@ -70,9 +68,7 @@ Public Class ComposeTests
         Dim c As ComposeMailMessageForm = Nothing
         Try
             For Each opener As String In {"btnCompose", "ComposeMailToolStripMenuItem"}
-                Part(sf, opener).PerformClick()
-                c = Newest(Of ComposeMailMessageForm)()
-                Activate(c)
+                c = OpenCompose(sf, opener)
                 Assert.False(main.Visible)
                 Part(c, "cbUsers").SelectedIndex = 1
                 If opener = "btnCompose" Then                   ' else no recipient added: Send takes the selected user
@@ -86,9 +82,7 @@ Public Class ComposeTests
             Assert.Equal({"btnCompose", "ComposeMailToolStripMenuItem"}, Mailbox("bob").Select(Function(r) r(5).ToString()))
             ' View once without files, a key under 8 letters, a recipient gone since the list was loaded.
             AddUser("gone", "gone1", "Gone User", 1, 0)
-            Part(main, "mnuCompose").PerformClick()
-            c = Newest(Of ComposeMailMessageForm)()
-            Activate(c)
+            c = OpenCompose(main, "mnuCompose")
             Part(c, "txtHeaderA").Text = "plain"
             Press(Part(c, "btn128"))
             Part(c, "txtDecrypt").Text = "short"
@@ -120,9 +114,7 @@ Public Class ComposeTests
         Dim main As DORLAZAMain = SignOn("admin", "admin1")
         Dim c As ComposeMailMessageForm = Nothing
         Try
-            Part(main, "mnuCompose").PerformClick()
-            c = Newest(Of ComposeMailMessageForm)()
-            Activate(c)
+            c = OpenCompose(main, "mnuCompose")
             Part(c, "cbUsers").SelectedIndex = 1
             Part(c, "txtHeaderA").Text = "top secret"
             Part(c, "txtHeaderB").Text = "it's B"
@@ -189,9 +181,7 @@ Public Class ComposeTests
             Assert.Empty(Application.OpenForms.OfType(Of ComposeMailMessageForm)())
             ' Reply to the plain one: back to its sender.
             Check(inbox, 0)
-            Part(inbox, "btnReply").PerformClick()
-            c = Newest(Of ComposeMailMessageForm)()
-            Activate(c)
+            c = OpenCompose(inbox, "btnReply")
             Assert.Equal({"admin      (EXTC.admin.SelbeRen)"}, Lines(Part(c, "lstSendTo")))
             Assert.Equal({Sent}, Send(c))
             Dim r As DataRow = Mailbox("admin").Single()
@@ -200,9 +190,7 @@ Public Class ComposeTests
             ' Forward the encrypted one with its key.
             Part(inbox, "lstFrom").SetItemChecked(0, False)
             Check(inbox, 4)
-            Part(inbox, "btnForward").PerformClick()
-            c = Newest(Of ComposeMailMessageForm)()
-            Activate(c)
+            c = OpenCompose(inbox, "btnForward")
             Assert.True(Part(c, "cb128").Checked)
             Part(c, "btnAdd").PerformClick()                   ' admin
             Assert.Equal({Sent}, Send(c))

@@ -74,6 +74,14 @@ Public MustInherit Class MailTests
         Return Application.OpenForms.OfType(Of T)().Last()
     End Function
 
+    ' Clicks the opener (a button or menu item) of owner and activates the compose window it opens.
+    Protected Shared Function OpenCompose(ByVal owner As Object, ByVal opener As String) As ComposeMailMessageForm
+        Part(owner, opener).PerformClick()
+        Dim c As ComposeMailMessageForm = Newest(Of ComposeMailMessageForm)()
+        Activate(c)
+        Return c
+    End Function
+
     Protected Shared Function OpenInbox(ByVal main As DORLAZAMain) As MailInbox
         Assert.Empty(Modal(Sub() Part(main, "mnuCheckMail").PerformClick()))
         Return Newest(Of MailInbox)()
