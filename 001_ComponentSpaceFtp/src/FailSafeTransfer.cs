@@ -25,6 +25,7 @@ namespace ComponentSpace.Ftp
 		private int retryCount;
 		private TimeSpan retryInterval;
 		private ManualResetEvent abortEvent;
+		private FtpClient runningClient;
 
 		/// <summary>
 		/// Constructs a fail safe transfer object for the given server and account.
@@ -118,6 +119,7 @@ namespace ComponentSpace.Ftp
 						ftpClient.SynchronizingObject = synchronizingObject;
 						ftpClient.DataConnectionType = dataConnectionType;
 						ftpClient.RemoteFile.TransferMode = transferMode;
+						runningClient = ftpClient;
 
 						// Connect to the server.
 						ftpClient.Connect(serverAddress, port, userName, password);
@@ -193,6 +195,7 @@ namespace ComponentSpace.Ftp
 						ftpClient.SynchronizingObject = synchronizingObject;
 						ftpClient.DataConnectionType = dataConnectionType;
 						ftpClient.RemoteFile.TransferMode = transferMode;
+						runningClient = ftpClient;
 
 						// Connect to the server.
 						ftpClient.Connect(serverAddress, port, userName, password);
@@ -246,8 +249,22 @@ namespace ComponentSpace.Ftp
 			Ftp.Trace("Aborting transfer.");
 
 			// Stays set until the next Upload or Download resets it, so it also stops a transfer
-			// that is waiting between attempts.
+			// that is waiting between attempts; a running attempt is aborted through its client.
 			abortEvent.Set();
+
+			FtpClient ftpClient = runningClient;
+
+			if (ftpClient != null)
+			{
+				try
+				{
+					ftpClient.BeginAbort();
+				}
+				catch (FtpException)
+				{
+					// The attempt has no operation and no connection to abort.
+				}
+			}
 		}
 
 		/// <summary>

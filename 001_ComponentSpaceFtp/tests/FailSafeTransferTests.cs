@@ -77,6 +77,15 @@ namespace ComponentSpace.Ftp.Tests
 			retries.Clear();
 			Assert.Contains("aborted", Assert.Throws<FtpException>(() => transfer.Download("f.bin", local + ".copy")).Message);
 			Assert.Equal(new[] {1, 2, 3}, retries);
+
+			// An Abort while an attempt is transferring stops that attempt through its client.
+			using (FtpServer server = new FtpServer())
+			{
+				FailSafeTransfer running = new FailSafeTransfer("127.0.0.1", server.Port, FtpServer.User, FtpServer.Password);
+				running.DataTransferred += (s, e) => { if (e.BytesTransferred == Dropped) running.Abort(); };
+				string big = server.LocalFile(FtpServer.Data(5000000));
+				Assert.Contains("aborted", Assert.Throws<FtpException>(() => running.Upload(big, "PendingUploads\\big.bin")).Message);
+			}
 		}
 	}
 }

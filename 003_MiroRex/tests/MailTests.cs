@@ -298,6 +298,11 @@ namespace MiroRex.Tests
                 Assert.Contains(lines, l => l.EndsWith("Sent: <hidden><CRLF>"));
                 Assert.DoesNotContain(Convert.ToBase64String(Encoding.ASCII.GetBytes("secret")), File.ReadAllText(log));
                 Assert.Equal(new[] { "start" }.Concat(lines).Concat(new[] { "end" }), recorder.Events);
+
+                SmtpClient quiet = NewClient(server, "Unlogged");
+                quiet.LogToFileName = "";
+                quiet.Send();
+                Assert.Equal(2, server.Messages().Length);
             }
         }
 

@@ -218,9 +218,9 @@ namespace MiroRex.Mail {
 			set { 
 				IOBase.CheckForNull(value);
 				logFileName = value;
-				// A new Log is created on each assignment, including an empty name. Before the
-				// first assignment, Logger returns null.
-				log = new Log(logFileName);
+				// A new Log is created on each assignment of a name; an empty name means no log,
+				// and Logger returns null, as before the first assignment.
+				log = logFileName != string.Empty ? new Log(logFileName) : null;
 			} 
 		}
 
