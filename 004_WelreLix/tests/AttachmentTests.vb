@@ -83,15 +83,19 @@ Public Class AttachmentTests
             Next
             Assert.Equal(3, Lines(Part(c, "lstFiles")).Count)
             Shut(c)
-            ' View once: each file once, and those left are dropped when the message is closed.
+            ' View once: each file once; closing asks while files are left, and they are gone once it is closed.
             c = Read(inbox, 1, boxes)
             Assert.Equal({"SelbeRen Program Message|The attachments are set to View Once.  You will only be able to open them One Time and they will then be removed from the Message."}, boxes)
             Part(c, "lstFiles").SelectedIndex = 0
             Modal(Sub() Raise(c, "lstFiles_DoubleClick"), "", Path.Combine(dir, "once"), DialogResult.OK, 1)
             Assert.Equal("xxx", File.ReadAllText(Path.Combine(dir, "once")).Substring(0, 3))
             Assert.Equal({"c.txt"}, Lines(Part(c, "lstFiles")))
-            boxes = Modal(Sub() Part(c, "btnClose").PerformClick(), "", "", DialogResult.Yes)
+            boxes = Modal(Sub() Part(c, "btnClose").PerformClick(), "", "", DialogResult.No)
             Assert.StartsWith("SelbeRen Program Message|If you close this message without downloading the remaining files", boxes.Single())
+            Assert.False(c.IsDisposed)
+            Part(c, "lstFiles").SelectedIndex = 0
+            Modal(Sub() Raise(c, "lstFiles_DoubleClick"), "", Path.Combine(dir, "twice"), DialogResult.OK, 1)
+            Assert.Empty(Modal(Sub() Part(c, "btnClose").PerformClick()))
             Assert.True(c.IsDisposed)
             c = Read(inbox, 1, boxes)
             Assert.Empty(Lines(Part(c, "lstFiles")))

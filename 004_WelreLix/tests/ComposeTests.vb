@@ -206,7 +206,9 @@ Public Class ComposeTests
     Public Sub ReplyAndForwardFromAnOpenMessage()
         Mailbox("bob", True)
         Mailbox("admin", True)
-        Post("admin", "bob", "asked", {"qa", "qb", "qc"})
+        Service().SendMail("k", Acct, "admin", "", "bob".PadRight(10), "1/2/2003 4:05:06 AM", "asked", "qa", "qb", "qc", "", 0, New wsEmail.MailOptions())
+        Post("admin", "bob", "once", Nothing, Options("intReadOnceC", 1))
+        Post("admin", "bob", "noforward", Nothing, Options("intNoForward", 1))
         Dim main As DORLAZAMain = SignOn("bob", "bob1")
         Dim inbox As MailInbox = Nothing, c As ComposeMailMessageForm = Nothing
         Try
@@ -218,13 +220,21 @@ Public Class ComposeTests
             Assert.Equal({Sent}, Send(c))
             Dim r As DataRow = Mailbox("admin").Single()
             Assert.Equal({"bob", "RE:  asked", "qa"}, {r(1), r(5), r(9)})
-            Assert.StartsWith("Original Message Dated:", r(10))
             c = Read(inbox, 0)
             Part(c, "btnForward").PerformClick()
             Part(c, "btnAdd").PerformClick()                   ' admin
             Assert.Equal({"admin      (EXTC.admin.SelbeRen)"}, Lines(Part(c, "lstSendTo")))
             Assert.Equal({Sent}, Send(c))
             Assert.Contains("Forwarded Message Re:  asked", Mailbox("admin").Select(Function(x) x(5).ToString()))
+            Assert.All(Mailbox("admin"), Sub(x) Assert.StartsWith("Original Message Dated:  1/2/2003 4:05:06 AM", x(10).ToString()))
+            ' Reply and Forward of a read-once message, Forward of a No Forward one, stay disabled.
+            Dim enabled As New List(Of Boolean)
+            For Each row As Integer In {1, 2}
+                c = Read(inbox, row)
+                enabled.AddRange({Part(c, "btnReply").Enabled, Part(c, "btnForward").Enabled})
+                Shut(c)
+            Next
+            Assert.Equal({False, False, True, False}, enabled)
         Finally
             Shut(c, inbox, main.frmStatus, main)
         End Try

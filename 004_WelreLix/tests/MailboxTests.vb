@@ -233,6 +233,11 @@ Public Class MailboxTests
             Assert.Single(Mailbox("admin"))                  ' read again: no second receipt
             Shut(Read(inbox, 0))
             Assert.Single(Mailbox("admin"))
+            Shut(inbox, main.frmStatus, main)
+            main = SignOn("admin", "admin1")                ' the receipt shows its text in section A
+            inbox = OpenInbox(main)
+            c = Read(inbox, 0)
+            Assert.Equal(Mailbox("admin").Single()(6).ToString().Replace(vbCr, ""), Part(c, "txtHeaderA").Text.Replace(vbCr, ""))
         Finally
             Shut(c, inbox, main.frmStatus, main)
         End Try

@@ -58,6 +58,8 @@ Partial Public Class ComposeMailMessageForm
                         End If
 
                     End If
+                    btnReply.Enabled = True
+                    btnForward.Enabled = (intNoForward = 0)
                     If intReadOnceA > 0 Then
                         intCurrentTimeA = 30
                         timerCurrentTimeA.Enabled = True
@@ -124,6 +126,7 @@ Partial Public Class ComposeMailMessageForm
                     PanelButtons.Enabled = False
                     Panel2.Enabled = False
                     txtHeaderA.Text = strMessageA
+                    If txtHeaderA.Text = "" Then txtHeaderA.Text = strMessage
                     txtHeaderB.Text = strMessageB
                     txtHeaderC.Text = strMessageC
                     txtFrom.Text = Trim(strFrom)
@@ -136,8 +139,6 @@ Partial Public Class ComposeMailMessageForm
                     Label7.Visible = False
                     cbUsers.Visible = False
                     btnAdd.Visible = False
-                    btnReply.Enabled = True
-                    btnForward.Enabled = True
                     btnDelete.Enabled = True
 
                 Case 2

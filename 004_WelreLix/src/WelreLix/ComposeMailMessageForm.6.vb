@@ -424,17 +424,18 @@ Partial Public Class ComposeMailMessageForm
                 ' can still be downloaded.
                 Select Case IntReturn
                     Case Windows.Forms.DialogResult.Yes
-                        Dim wsDORLAZA As New wsEmail.DORLAZAWebService
-                        Dim bContinue As Boolean = (wsDORLAZA.UpdateFileCount("SERVICE_KEY_PLACEHOLDER", intMsgID))
-                        ' The form closes whatever UpdateFileCount returns.
-                        If bContinue = True Then
-                            'Existing Files have been Deleted
-                        Else
-                            'Files Could not be Deleted
-                        End If
                     Case Else
                         Exit Sub
                 End Select
+            End If
+            ' The files are gone once the message was opened and closed, whether or not any were left.
+            Dim wsDORLAZA As New wsEmail.DORLAZAWebService
+            Dim bContinue As Boolean = (wsDORLAZA.UpdateFileCount("SERVICE_KEY_PLACEHOLDER", intMsgID))
+            ' The form closes whatever UpdateFileCount returns.
+            If bContinue = True Then
+                'Existing Files have been Deleted
+            Else
+                'Files Could not be Deleted
             End If
         End If
         Me.Close()

@@ -322,10 +322,10 @@ Partial Public Class ComposeMailMessageForm
         If txtSubject.Text.ToString.StartsWith("RE:") Then
         Else : txtSubject.Text = "RE:  " & txtSubject.Text
         End If
-        ' This check keeps the header from being added twice. It must run before txtMsgDate is
-        ' overwritten, so that it records the original date.
+        ' This check keeps the header from being added twice. The header records the message's own
+        ' date (strReceived): LoadUsers has already set txtMsgDate to now.
         If txtHeaderB.Text.ToString.StartsWith("Original Message Dated:") Then
-        Else : txtHeaderB.Text = "Original Message Dated:  " & txtMsgDate.Text & vbCrLf & vbCrLf & txtHeaderB.Text
+        Else : txtHeaderB.Text = "Original Message Dated:  " & Trim(strReceived) & vbCrLf & vbCrLf & txtHeaderB.Text
         End If
         txtSubject.ReadOnly = False
         txtMsgDate.Text = System.DateTime.Now.ToString
@@ -487,7 +487,7 @@ Partial Public Class ComposeMailMessageForm
         Else : txtSubject.Text = "Forwarded Message Re:  " & txtSubject.Text
         End If
         If txtHeaderB.Text.ToString.StartsWith("Original Message Dated:") Then
-        Else : txtHeaderB.Text = "Original Message Dated:  " & txtMsgDate.Text & vbCrLf & vbCrLf & txtHeaderB.Text
+        Else : txtHeaderB.Text = "Original Message Dated:  " & Trim(strReceived) & vbCrLf & vbCrLf & txtHeaderB.Text
         End If
         txtMsgDate.Text = System.DateTime.Now.ToString
         txtSubject.Text = Trim(txtSubject.Text)

@@ -505,6 +505,7 @@ Public Class MailInbox
         readEmail.intAttachedFiles = DataGrid1.Item(intIndex, 17)
         readEmail.intViewOnce = DataGrid1.Item(intIndex, 19)
         readEmail.intPostDestruct = DataGrid1.Item(intIndex, 20)
+        readEmail.intNoForward = DataGrid1.Item(intIndex, 21)
         readEmail.intADWarning = DataGrid1.Item(intIndex, 25)
         readEmail.strAcct = strAcct
         readEmail.strCompanyID = strCompanyID
