@@ -57,7 +57,7 @@ if [[ "$1" == *.exe ]]; then
 	cp "$(command -v mono-sgen)" "$RUN_DIR/$NAME" || exit 1
 	set -- "$RUN_DIR/$NAME" "$@"
 	if [ -z "$DISPLAY" ]; then
-		set -- xvfb-run -a sh -c 'matchbox-window-manager -use_titlebar no & exec "$@"' sh "$@"
+		set -- xvfb-run -a sh -c 'openbox & exec "$@"' sh "$@"
 	fi
 fi
 if [ $# -gt 0 ]; then

@@ -37,7 +37,13 @@ Public Class ComposeTests
             Assert.Equal({"admin      (EXTC.admin.SelbeRen)", "bob        (EXTC.bob.SelbeRen)"}, Lines(Part(c, "lstSendTo")))
             Assert.Equal({"No More Users to Send To!"}, Lines(Part(c, "cbUsers")))
             Part(c, "txtSubject").Text = "Options"
-            Part(c, "txtHeaderA").Text = "first"
+            Part(c, "txtHeaderA").Text = "fstXX"                 ' its context menu's Delete, then Paste at the caret
+            Part(c, "txtHeaderA").Select(3, 2)
+            Part(c, "mnuDelete").PerformClick()
+            Clipboard.SetText("ir")
+            Part(c, "txtHeaderA").Select(1, 0)
+            Part(c, "mnuPaste").PerformClick()
+            Assert.Equal("first", Part(c, "txtHeaderA").Text)
             Part(c, "txtHeaderB").Text = "it's second"
             Part(c, "txtHeaderB").SelectAll()
             Part(c, "btnBoldB").PerformClick()

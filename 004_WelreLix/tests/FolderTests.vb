@@ -44,11 +44,15 @@ Public Class FolderTests
     Public Sub FoldersAreAddedRemovedAndKeptByTheService()
         Dim f As ComposeMailMessageForm = Shown()
         Try
+            ' A mouse reaches each folder button: nothing lies over its middle.
+            Dim buttons() As String = {"btnAddFolder", "btnRemoveFolder", "btnAddSub", "btnRemoveSub"}
+            Assert.Equal(buttons, buttons.Select(Function(b) f.GetChildAtPoint(CType(LocalServer.Find(f, b), Control).Bounds.Location + New Drawing.Size(57, 11)).Name))
             Assert.Empty(Click(f, "btnAddFolder", "Work"))
             Assert.Equal("SelbeRen Program Message|Folder Already Exists!!!", Click(f, "btnAddFolder", "Work ").Single())
             Assert.Empty(Click(f, "btnAddSub", "Reports"))
             Tree(f).SelectedNode = Tree(f).Nodes(0)
             Assert.Empty(Click(f, "btnAddSub", "Reports"))
+            Assert.Empty(Click(f, "btnAddSub", "Plans"))
             Assert.Contains("You must first remove all Sub Folders", Click(f, "btnRemoveFolder").Single())
             f.Close()
         Finally
@@ -59,12 +63,14 @@ Public Class FolderTests
         Try
             Dim work As TreeNode = Tree(f).Nodes.Cast(Of TreeNode)().Single()
             Assert.Equal("Work", work.Text)
-            Assert.Equal("Reports", work.Nodes.Cast(Of TreeNode)().Single().Text)
+            Assert.Equal({"Reports", "Plans"}, work.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
             Tree(f).SelectedNode = work
             Click(f, "btnRemoveSub")
-            Assert.Equal(1, work.Nodes.Count)
-            Tree(f).SelectedNode = work.Nodes(0)
-            Click(f, "btnRemoveSub")
+            Assert.Equal(2, work.Nodes.Count)
+            For Each n As TreeNode In work.Nodes.Cast(Of TreeNode)().ToList()
+                Tree(f).SelectedNode = n
+                Click(f, "btnRemoveSub")
+            Next
             Assert.Equal(0, work.Nodes.Count)
             Tree(f).SelectedNode = work
             Assert.Empty(Click(f, "btnRemoveFolder"))

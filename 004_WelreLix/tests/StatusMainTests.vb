@@ -85,7 +85,16 @@ Public Class StatusMainTests
             Assert.Equal("New Mail:  " & Count("admin", 0) & "   Inbox Items:  " & Count("admin", 1), Part(main, "lblMail").Text)
             Dim about As List(Of String) = fx.CloseBoxes(Sub() Part(main, "mnuAbout").PerformClick())
             Assert.StartsWith("SelbeRen Message|Copyright Briravel Systems 2006.", Assert.Single(about))
+            ' The tray's About and Setup Users do as the main window's About and Setup Users > Add User.
+            Dim tray As List(Of String) = fx.CloseBoxes(Sub()
+                                                            Part(main.frmStatus, "AboutSelbeRenToolStripMenuItem").PerformClick()
+                                                            Part(main.frmStatus, "SetupUsersToolStripMenuItem").PerformClick()
+                                                        End Sub)
+            Assert.Equal(about.Concat({"SelbeRen User Management (Add User)"}), tray.Concat(Application.OpenForms.OfType(Of NewUserPage)().Select(Function(p) p.Text)))
         Finally
+            For Each p As NewUserPage In Application.OpenForms.OfType(Of NewUserPage)().ToList()
+                p.Close()
+            Next
             Shut(main, main.frmStatus)
         End Try
     End Sub

@@ -110,6 +110,14 @@ Public Class UserAdminTests
             Assert.StartsWith("SelbeRen Message|You have reached the Limit of Allowable Users.", Assert.Single(boxes))
             Assert.True(page Is Nothing OrElse page.IsDisposed)
             Assert.True(main.Visible)
+            ' Full: Edit User and Delete User still open, with the counts.
+            Dim shown As New List(Of String)
+            For Each menu As String In {"mnuEditUser", "mnuDeleteUser"}
+                page = Open(main, menu, boxes)
+                shown.AddRange(boxes)
+                If page IsNot Nothing AndAlso Not page.IsDisposed Then shown.Add(Part(page, "lblCurrentUser").Text) : page.Close()
+            Next
+            Assert.Equal({"Current User Count: 5", "Current User Count: 5"}, shown)
         Finally
             Drop(added.ToArray())
             Shut(main, main.frmStatus)

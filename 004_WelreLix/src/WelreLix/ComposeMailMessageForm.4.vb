@@ -1715,9 +1715,9 @@ Partial Public Class ComposeMailMessageForm
         Me.tvFolders.BackColor = System.Drawing.Color.Silver
         Me.tvFolders.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.999999!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.tvFolders.ForeColor = System.Drawing.Color.White
-        Me.tvFolders.Location = New System.Drawing.Point(4, 8)
+        Me.tvFolders.Location = New System.Drawing.Point(4, 73)
         Me.tvFolders.Name = "tvFolders"
-        Me.tvFolders.Size = New System.Drawing.Size(262, 186)
+        Me.tvFolders.Size = New System.Drawing.Size(262, 121)
         Me.tvFolders.TabIndex = 75
         '
         'btnAddFolder

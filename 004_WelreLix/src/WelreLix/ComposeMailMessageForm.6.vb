@@ -571,18 +571,19 @@ Partial Public Class ComposeMailMessageForm
             Next
 
             For j As Integer = 0 To intCount
-                Try
-                    ' Only the first child of each root is sent. A root with no children throws on
-                    ' FirstNode, and the Catch skips it.
-                    If tvFolders.Nodes(j).FirstNode.Text <> "" Then
-                        udFolders.intLocation = 1
-                        udFolders.strParentFolder = tvFolders.Nodes(j).FirstNode.Parent.Text
-                        udFolders.strFolderName = tvFolders.Nodes(j).FirstNode.Text
-                        Dim intRedirect As DataSet = wsDORLAZA.UpdateFolders("SERVICE_KEY_PLACEHOLDER", strAcct, strUser, udFolders, 1)
+                ' Every child of each root is sent.
+                For Each ndSub As TreeNode In tvFolders.Nodes(j).Nodes
+                    Try
+                        If ndSub.Text <> "" Then
+                            udFolders.intLocation = 1
+                            udFolders.strParentFolder = ndSub.Parent.Text
+                            udFolders.strFolderName = ndSub.Text
+                            Dim intRedirect As DataSet = wsDORLAZA.UpdateFolders("SERVICE_KEY_PLACEHOLDER", strAcct, strUser, udFolders, 1)
 
-                    End If
-                Catch
-                End Try
+                        End If
+                    Catch
+                    End Try
+                Next
 
             Next
         End If

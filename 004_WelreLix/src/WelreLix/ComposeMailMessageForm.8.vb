@@ -715,7 +715,16 @@ Partial Public Class ComposeMailMessageForm
         strNew = txtHeaderA.Text
 
         pos = New Point()
+        ' The clipboard's text goes in at the caret, in place of any selection.
+        strNew = strNew.Remove(txtHeaderA.SelectionStart, txtHeaderA.SelectionLength).Insert(txtHeaderA.SelectionStart, Clipboard.GetText())
+        txtHeaderA.Text = strNew
+    End Sub
 
+    ''' <summary>
+    ''' Delete removes the selection from txtHeaderA, as Cut does, leaving the clipboard alone.
+    ''' </summary>
+    Private Sub mnuDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDelete.Click
+        txtHeaderA.Text = txtHeaderA.Text.Remove(txtHeaderA.SelectionStart, txtHeaderA.SelectionLength)
     End Sub
     ''' <summary>
     ''' Returns the character index under a point given in screen coordinates, which PointToClient

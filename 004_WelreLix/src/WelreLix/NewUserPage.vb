@@ -64,7 +64,7 @@ Public Class NewUserPage
         lblMaxUsers.Text = "Max Users: " & intMaxUsers
         intCurrent = wsUsers.GetUserCount("YOUR_ACCOUNT_ID", strAcct)
         lblCurrentUser.Text = "Current User Count: " & intCurrent
-        If intCurrent = intMaxUsers Then
+        If intCurrent = intMaxUsers And intFunction = 1 Then
             MessageBox.Show("You have reached the Limit of Allowable Users.  Either Delete Existing Users or Call SelbeRen for Additional Users.", "SelbeRen Message", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Me.Close()
         End If

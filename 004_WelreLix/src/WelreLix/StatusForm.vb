@@ -756,6 +756,18 @@ Namespace WelreLix
 
         End Sub
 
+        Private Sub SetupUsersToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetupUsersToolStripMenuItem.Click
+            ' As the main window's Setup Users > Add User, where that menu is enabled (administrators).
+            Dim frmMain As SelbeRen_Email.DORLAZAMain = frmPassed
+            If frmMain.mnuUsers.Enabled Then
+                frmMain.mnuAddUser.PerformClick()
+            End If
+        End Sub
+
+        Private Sub AboutSelbeRenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutSelbeRenToolStripMenuItem.Click
+            CType(frmPassed, SelbeRen_Email.DORLAZAMain).mnuAbout.PerformClick()
+        End Sub
+
         Private Sub HideStatusScreenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HideStatusScreenToolStripMenuItem.Click
             Me.Hide()
         End Sub
