@@ -1,9 +1,14 @@
 Partial Class OvalButton
     Inherits System.Windows.Forms.UserControl
 
-    'UserControl overrides dispose to clean up the component list.
+    'UserControl overrides dispose to clean up the component list and the brushes.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then If Not (components Is Nothing) Then components.Dispose()
+        If disposing Then
+            ButtonBrush.Dispose()
+            FocusBrush.Dispose()
+            TextBrush.Dispose()
+        End If
         MyBase.Dispose(disposing)
     End Sub
     'Required by the Control Designer

@@ -209,6 +209,7 @@ Public Class OvalButton
         ' The text is centred. An 80 by 35 button with text measuring 60 by 13 draws it at (10,
         ' 11). Text wider than the button gets a negative offset and is cut off at both sides.
         cg.DrawString(xtext, Font, TextBrush, (width - size.Width) / 2.0F, (height - size.Height) / 2.0F)
+        cg.Dispose()
     End Sub
     'Method override: Button must repaint itself when W.forms asks for it
     Private Sub OvalButton_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles MyBase.Paint
@@ -229,9 +230,12 @@ Public Class OvalButton
             'TABSTOP ORDER causes the button to have focus
             'Pen thickness is set at 1 so in increase drawing by 2 at each end replacing
             'CG.Pen with a pen in paint first then Call DrawEllips method by CG.
-            cg.DrawEllipse(New Pen(FocusBrush), 2, 2, width - 4, height - 4)
+            Dim FocusPen As New Pen(FocusBrush)
+            cg.DrawEllipse(FocusPen, 2, 2, width - 4, height - 4)
+            FocusPen.Dispose()
         End If
         cg.DrawString(xtext, Font, TextBrush, (width - size.Width) / 2.0F, (height - size.Height) / 2.0F)
+        cg.Dispose()
     End Sub
     'Method override: Button must repaint itself when control has been clicked
     'Provides visual emulation when clicked by repainting the control 1 pixel off
@@ -256,6 +260,8 @@ Public Class OvalButton
             cg.DrawEllipse(PaintPen, 3, 3, width - 6, height - 6)
         End If
         cg.DrawString(xtext, Font, TextBrush, (width - size.Width) / 2.0F, (height - size.Height) / 2.0F)
+        PaintPen.Dispose()
+        cg.Dispose()
     End Sub
     Private Sub OvalButton_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MyBase.MouseUp
         ' Repainting before raising the events means handlers run with the normal look restored.
