@@ -1,8 +1,12 @@
 using System;
 using System.Collections.Generic;
+using System.Collections.Specialized;
 using System.Diagnostics;
 using System.IO;
 using System.Linq;
+using System.Reflection;
+using System.Runtime.Serialization;
+using System.Runtime.Serialization.Formatters.Soap;
 using System.Security.Cryptography;
 using System.Text;
 using System.Threading;
@@ -86,6 +90,7 @@ namespace MiroRex.Tests
                 client.Priority = MessagePriority.High;
                 client.RequestReturnReceipt = true;
                 client.Headers.Add("X-Order", "42");
+                client.Headers.Add("X-Note", "one\r\nX-Injected: yes");
                 client.Send();
 
                 Received message = server.Messages().Single();
@@ -97,6 +102,7 @@ namespace MiroRex.Tests
                 Assert.Equal(new[] { "2" }, message.Header("X-Priority"));
                 Assert.Equal(new[] { "Sender <sender@example.com>" }, message.Header("Return-Receipt-To"));
                 Assert.Equal(new[] { "42" }, message.Header("X-Order"));
+                Assert.Empty(message.Header("X-Injected"));
                 // The header block ends with a blank line; a body line starting with a dot keeps it.
                 Assert.Contains("\r\n\r\nThis is a multi-part message in MIME format.", message.Raw);
                 Assert.Equal("text/plain", message.Parts.Single().ContentType);
@@ -152,7 +158,7 @@ namespace MiroRex.Tests
                 client.EncryptionKey = "key12345";
                 client.Send();
 
-                byte[] cipher = Convert.FromBase64String(server.Messages().Single().Parts[0].Raw.Trim());
+                byte[] cipher = server.Messages().Single().Parts[0].Data;
                 using (ICryptoTransform decryptor = new RijndaelManaged().CreateDecryptor(Encoding.Unicode.GetBytes("key12345"), new byte[16]))
                     Assert.Equal("top secret", Encoding.UTF8.GetString(decryptor.TransformFinalBlock(cipher, 0, cipher.Length)));
             }
@@ -192,6 +198,14 @@ namespace MiroRex.Tests
                 SmtpClient all = new SmtpClient("127.0.0.1", server.Port);
                 all.EndSendAll(all.BeginSendAll(NewMessage("all one"), NewMessage("all two")));
                 Assert.Equal(new[] { "async one", "all one", "all two" }, server.Messages().Select(m => m.Header("Subject").Single()));
+
+                // A begun send sends the message it was begun with, though the client's message is
+                // replaced, as the next BeginSend does, before the worker reads it.
+                SmtpClient shared = new SmtpClient("127.0.0.1", server.Port);
+                IAsyncResult first = shared.BeginSend(NewMessage("first"));
+                shared.EmailMessage = NewMessage("second");
+                shared.EndSend(first);
+                Assert.Equal(new[] { "first" }, server.Messages().Last().Header("Subject"));
 
                 SmtpClient refused = new SmtpClient("127.0.0.1", MailServer.ClosedPort());
                 refused.Retries = 0;
@@ -299,6 +313,14 @@ namespace MiroRex.Tests
                 Assert.DoesNotContain(Convert.ToBase64String(Encoding.ASCII.GetBytes("secret")), File.ReadAllText(log));
                 Assert.Equal(new[] { "start" }.Concat(lines).Concat(new[] { "end" }), recorder.Events);
 
+                // A log opened again, or while open, still notifies its loggers.
+                Log reused = new Log(Path.Combine(folder, "reused.log"));
+                Recorder again = new Recorder();
+                reused.RegisterLogger(again);
+                foreach (string name in new[] { "OpenWrite", "Close", "OpenWrite", "OpenWrite", "Close" })
+                    typeof(Log).GetMethod(name, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(reused, null);
+                Assert.Equal(new[] { "start", "end", "start", "end", "start", "end" }, again.Events);
+
                 SmtpClient quiet = NewClient(server, "Unlogged");
                 quiet.LogToFileName = "";
                 quiet.Send();
@@ -338,6 +360,12 @@ namespace MiroRex.Tests
                     Assert.Equal(new byte[] { 1, 2, 3 }, received.Parts[1].Data);
                 }
                 Assert.Equal(3, File.ReadAllLines(log).Count(l => l.Contains("Sent: QUIT")));
+
+                // A file holding any other type is refused, not built.
+                string other = Path.Combine(folder, "other.soap");
+                using (FileStream stream = File.Create(other))
+                    new SoapFormatter().Serialize(stream, new StringCollection());
+                Assert.Throws<SerializationException>(() => client.DeserializeSmtpClient(other, false));
             }
         }
 

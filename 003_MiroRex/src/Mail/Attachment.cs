@@ -28,8 +28,8 @@ namespace MiroRex.Mail
         public Attachment(string fileName, byte[] fileData)
         {
             this.fileName = fileName;
-            // Null is accepted here, yet FileSize and FileBase64Data dereference fileData.
-            this.fileData = fileData; // fileData not checked for null (allowed to be empty file)
+            // Null is accepted here and stored as an empty file.
+            this.fileData = fileData != null ? fileData : new byte[0]; // allowed to be empty file
             this.contentType = GenerateContentType(Path.GetExtension(this.fileName));
         }
 

@@ -73,7 +73,6 @@ namespace MiroRex.Mail
 				((IDisposable)streamWriter).Dispose();
 				streamWriter = null;
 				opened = false;
-				loggers.Clear();
 			}
 		}
 		internal void Write(string log)

@@ -28,16 +28,16 @@ namespace MiroRex.Mail
 			if (emailMessage.FromName != string.Empty)
 				builder.AppendFormat("From: \"{0}\" <{1}>{2}", IsAscii(emailMessage.FromName) ? 
 					emailMessage.FromName : ConvertHeader(emailMessage.FromName, 
-					emailMessage.BodyEncoding), emailMessage.FromAddress, CrLf);
+					emailMessage.BodyEncoding), SmtpMailSender.StripLineBreaks(emailMessage.FromAddress), CrLf);
 			else
-				builder.AppendFormat("From: <{0}>{1}", emailMessage.FromAddress, CrLf);
+				builder.AppendFormat("From: <{0}>{1}", SmtpMailSender.StripLineBreaks(emailMessage.FromAddress), CrLf);
 
 			if (emailMessage.ToName != string.Empty)
 				builder.AppendFormat("To: \"{0}\" <{1}>{2}", IsAscii(emailMessage.ToName) ? 
 					emailMessage.ToName : ConvertHeader(emailMessage.ToName, 
-					emailMessage.BodyEncoding), emailMessage.ToAddress, CrLf);
+					emailMessage.BodyEncoding), SmtpMailSender.StripLineBreaks(emailMessage.ToAddress), CrLf);
 			else
-				builder.AppendFormat("To: <{0}>{1}", emailMessage.ToAddress, CrLf);
+				builder.AppendFormat("To: <{0}>{1}", SmtpMailSender.StripLineBreaks(emailMessage.ToAddress), CrLf);
 			
 			// Add to
 			foreach (EmailAddress address in emailMessage.Recipients)
@@ -76,11 +76,11 @@ namespace MiroRex.Mail
 			 * Return-Receipt-To: Email Name <email@domain.com> */
 			if (emailMessage.RequestReturnReceipt == true)
 			{
-				builder.AppendFormat("Return-Receipt-To: {0}{1}", 
+				builder.AppendFormat("Return-Receipt-To: {0}{1}", SmtpMailSender.StripLineBreaks(
 					emailMessage.ReturnReceiptTo != string.Empty ? emailMessage.ReturnReceiptTo : 
 					emailMessage.FromName != string.Empty ? 
 					string.Format("{0} <{1}>", emailMessage.FromName, 
-					emailMessage.FromAddress) :  emailMessage.FromAddress, CrLf);
+					emailMessage.FromAddress) :  emailMessage.FromAddress), CrLf);
 			}
 			builder.AppendFormat("X-Mailer: MiroRex SMTP Client, Version: {0}{1}", 
 				Assembly.GetExecutingAssembly().GetName().Version.ToString(), CrLf);
@@ -106,7 +106,9 @@ namespace MiroRex.Mail
 			else
 				builder.AppendFormat("Content-Type: text/html; charset=\"{0}\"{1}", emailMessage.BodyEncoding.BodyName, CrLf);
 
-			if (emailMessage.BodyTransferEncoding == BodyTransferEncoding.QuotedPrintable) 
+			// An encrypted body is base64 whatever the transfer encoding asked for.
+			if (emailMessage.BodyTransferEncoding == BodyTransferEncoding.QuotedPrintable && 
+				!(emailMessage.EncryptMessage && emailMessage.EncryptionKey != string.Empty)) 
 				builder.AppendFormat("Content-Transfer-Encoding: quoted-printable{0}{1}", CrLf, CrLf);
 			else
 				builder.AppendFormat("Content-Transfer-Encoding: base64{0}{1}", CrLf, CrLf);
@@ -118,8 +120,8 @@ namespace MiroRex.Mail
 				body = emailMessage.BodyEncoding.GetString(IOBase.ReadFile(emailMessage.Body));
 
 			if (emailMessage.EncryptMessage && emailMessage.EncryptionKey != string.Empty)
-				body = EncryptMessage(emailMessage.EncryptionKey, 
-					emailMessage.BodyEncoding.GetBytes(body));
+				body = IOBase.SplitBase64String(EncryptMessage(emailMessage.EncryptionKey, 
+					emailMessage.BodyEncoding.GetBytes(body)));
 			else
 			{
 				if (emailMessage.BodyTransferEncoding == BodyTransferEncoding.QuotedPrintable)
@@ -201,11 +203,15 @@ namespace MiroRex.Mail
 			}
 			return sb.ToString();
 		}
+		/// <summary>
+		/// A line break counts as not ASCII too, so text holding one is written encoded and
+		/// cannot start a header line of its own.
+		/// </summary>
 		private static bool IsAscii(string chars)
 		{
 			for (int i = 0; i < chars.Length; i++)
 			{
-				if (chars[i] > 127)
+				if (chars[i] > 127 || chars[i] == '\r' || chars[i] == '\n')
 					return false;
 			}
 

@@ -630,7 +630,7 @@ namespace MiroRex.Mail
             ///
             /// Send the mail.
             ///
-            smtpSender.SendMessage ( this.emailMessage );
+            smtpSender.SendMessage ( emailMessage );
 
          }
 
@@ -679,7 +679,7 @@ namespace MiroRex.Mail
             foreach ( IEmailMessage email in emailMessages )
             {
                emailMessage = email;
-               smtpSender.SendMessage ( emailMessage );
+               smtpSender.SendMessage ( email );
             }
 
          }
@@ -727,7 +727,7 @@ namespace MiroRex.Mail
          ///
          /// For more info refer to <see cref="Send()"></see>.
          ///
-         return beginSend.BeginInvoke ( callback, state  );
+         return beginSend.BeginInvoke ( emailMessage, callback, state  );
       }
 
       public IAsyncResult BeginSend ( AsyncCallback callback, object state, IEmailMessage emailMessage )
@@ -876,7 +876,7 @@ namespace MiroRex.Mail
          {
             using ( FileStream fileStream = new FileStream ( source, FileMode.Open, FileAccess.Read, FileShare.None ) )
             {
-               smtpClient = new SoapFormatter ().Deserialize ( fileStream ) as ISmtpClient;
+               smtpClient = new SoapFormatter () { Binder = new LibraryTypeBinder () }.Deserialize ( fileStream ) as ISmtpClient;
             }
          }
          else
@@ -889,7 +889,7 @@ namespace MiroRex.Mail
                memStream.Write ( buffer, 0, buffer.Length );
                memStream.Seek ( 0, SeekOrigin.Begin );
 
-               smtpClient = new SoapFormatter ().Deserialize ( memStream ) as ISmtpClient;
+               smtpClient = new SoapFormatter () { Binder = new LibraryTypeBinder () }.Deserialize ( memStream ) as ISmtpClient;
             }
             finally
             {
@@ -945,7 +945,7 @@ namespace MiroRex.Mail
          {
             using ( FileStream fileStream = new FileStream ( source, FileMode.Open, FileAccess.Read, FileShare.None ) )
             {
-               emailMessage = new SoapFormatter ().Deserialize ( fileStream ) as IEmailMessage;
+               emailMessage = new SoapFormatter () { Binder = new LibraryTypeBinder () }.Deserialize ( fileStream ) as IEmailMessage;
             }
          }
          else
@@ -958,7 +958,7 @@ namespace MiroRex.Mail
                memStream.Write ( buffer, 0, buffer.Length );
                memStream.Seek ( 0, SeekOrigin.Begin );
 
-               emailMessage = new SoapFormatter ().Deserialize ( memStream ) as IEmailMessage;
+               emailMessage = new SoapFormatter () { Binder = new LibraryTypeBinder () }.Deserialize ( memStream ) as IEmailMessage;
             }
             finally
             {
@@ -1015,7 +1015,7 @@ namespace MiroRex.Mail
          {
             using ( FileStream fileStream = new FileStream ( source, FileMode.Open, FileAccess.Read, FileShare.None ) )
             {
-               connectionArgs = new SoapFormatter ().Deserialize ( fileStream ) as IConnectionArgs;
+               connectionArgs = new SoapFormatter () { Binder = new LibraryTypeBinder () }.Deserialize ( fileStream ) as IConnectionArgs;
             }
          }
          else
@@ -1028,7 +1028,7 @@ namespace MiroRex.Mail
                memStream.Write ( buffer, 0, buffer.Length );
                memStream.Seek ( 0, SeekOrigin.Begin );
 
-               connectionArgs = new SoapFormatter ().Deserialize ( memStream ) as IConnectionArgs;
+               connectionArgs = new SoapFormatter () { Binder = new LibraryTypeBinder () }.Deserialize ( memStream ) as IConnectionArgs;
             }
             finally
             {
@@ -1069,6 +1069,33 @@ namespace MiroRex.Mail
          /// the contents of this method with the code editor.
          ///
          components = new Container ();
+      }
+
+      /// <summary>
+      /// Lets the deserialize methods build only the types that a serialized client, message or
+      /// connection arguments hold: the library's own types and, from mscorlib, strings, arrays,
+      /// ArrayList and the System.Text encodings. Any other type in the source is refused.
+      /// </summary>
+      sealed class LibraryTypeBinder : SerializationBinder
+      {
+         public override Type BindToType ( string assemblyName, string typeName )
+         {
+            Type type = Type.GetType ( typeName + ", " + assemblyName, false );
+            Type element = type;
+
+            while ( element != null && element.HasElementType )
+               element = element.GetElementType ();
+
+            if ( element != null && element.Assembly == typeof ( SmtpClient ).Assembly )
+               return type;
+
+            if ( element != null && element.Assembly == typeof ( object ).Assembly &&
+               ( element.IsPrimitive || element == typeof ( string ) || element == typeof ( object ) ||
+               element == typeof ( System.Collections.ArrayList ) || element.Namespace == "System.Text" ) )
+               return type;
+
+            throw new SerializationException ( "Type " + typeName + " is not allowed here." );
+         }
       }
 
       #endregion

@@ -424,7 +424,7 @@ namespace MiroRex.Mail
 			return int.Parse(smtpResponse.Substring(0, 3));
 		}
 
-		private static string StripLineBreaks(string value)
+		internal static string StripLineBreaks(string value)
 		{
 			if (value == null)
 			{
