@@ -1,6 +1,7 @@
 using System;
 using System.Collections;
 using System.Linq;
+using System.Threading;
 using MiroRex.Collections;
 using MiroRex.Mail;
 using Xunit;
@@ -55,20 +56,40 @@ namespace MiroRex.Tests
             EmailAddressCollection.Synchronized(list).Add("d@example.com");
             Assert.Equal(new[] { "b", "c", "a", "d" }, ((EmailAddress[])list.ToArray(typeof(EmailAddress))).Select(a => a.Address.Substring(0, 1)));
 
+            // An empty collection sorts and takes an Insert at Count; wrappers over wrappers count
+            // the elements; a read-only view does not reorder.
+            EmailAddressCollection none = new EmailAddressCollection();
+            none.Sort(new ByAddress());
+            none.Insert(0, b);
+            none.Insert(1, list[1]);
+            Assert.Equal(new[] { "b", "c" }, Addresses(none));
+            Assert.Equal(2, EmailAddressCollection.Synchronized(EmailAddressCollection.ReadOnly(none)).Count);
+            Assert.Equal(2, EmailAddressCollection.ReadOnly(EmailAddressCollection.FixedSize(none)).Count);
+            Assert.Throws<NotSupportedException>(() => EmailAddressCollection.ReadOnly(none).Reverse());
+            Assert.Equal(new[] { "b", "c" }, Addresses(none));
+
             AttachmentCollection attachments = new AttachmentCollection();
-            attachments.Add("one.bin", new byte[] { 1 });
+            attachments.Sort();
+            attachments.Insert(0, new Attachment("one.bin", new byte[] { 1 }));
             Attachment two = new Attachment("two.bin", new byte[] { 2 });
             attachments.Insert(0, two);
             Assert.Equal(new[] { "two.bin", "one.bin" }, attachments.Cast<Attachment>().Select(a => a.FileName));
+            Assert.Equal(2, AttachmentCollection.Synchronized(AttachmentCollection.FixedSize(attachments)).Count);
+            Assert.Throws<NotSupportedException>(() => AttachmentCollection.ReadOnly(attachments).Reverse());
+            attachments.Insert(2, two);
+            attachments.Remove(two);
+            Assert.Equal(1, attachments.IndexOf(two, 1));
             attachments.Remove(two);
             Assert.False(attachments.Contains(two));
 
             SmtpServerCollection servers = new SmtpServerCollection();
+            servers.Sort();
             servers.Add("first.example", 25);
             SmtpServer second = new SmtpServer("second.example", 2525);
             servers.Insert(0, second);
+            servers.InsertRange(2, new[] { new SmtpServer("third.example", 25) });
             Assert.Equal(0, servers.IndexOf(second));
-            Assert.Equal(new[] { "second.example", "first.example" }, servers.ToArray().Cast<SmtpServer>().Select(s => s.HostName));
+            Assert.Equal(new[] { "second.example", "first.example", "third.example" }, servers.ToArray().Cast<SmtpServer>().Select(s => s.HostName));
         }
 
         [Fact]
@@ -95,6 +116,12 @@ namespace MiroRex.Tests
             foreach (int value in values.Except(removed))
                 tree.Remove(new BinaryNode(value));
             Assert.True(tree.IsEmpty());
+
+            // Without a comparer the elements are compared.
+            BinarySearchTree plain = new BinarySearchTree();
+            plain.Add(new BinaryNode(2));
+            plain.Add(new BinaryNode(1));
+            Assert.True(plain.Contains(new BinaryNode(1)));
         }
 
         [Fact]
@@ -127,6 +154,26 @@ namespace MiroRex.Tests
             assigned.Assign(list);
             Assert.Equal(new object[] { 3, 5, 7 }, assigned.Cast<object>());
             Assert.Equal(new object[] { 3, 5, 6 }, copy.Cast<object>());
+
+            // Holding the wrapper's SyncRoot keeps other threads out of the wrapper.
+            SingleLinkedList sync = list.Synchronized();
+            Thread add = new Thread(() => sync.Add(8));
+            lock (sync.SyncRoot)
+            {
+                add.Start();
+                Assert.False(add.Join(300));
+            }
+            Assert.True(add.Join(10000));
+
+            // A null item added with Add is found, compared and sorted; Insert at Count appends.
+            SingleLinkedList withNull = new SingleLinkedList();
+            withNull.Add(2);
+            withNull.Add(null);
+            withNull.Insert(2, 1);
+            Assert.Equal(1, withNull.IndexOf(null));
+            withNull.Sort();
+            Assert.Equal(new object[] { null, 1, 2 }, withNull.Cast<object>());
+            Assert.True(withNull.Equals(withNull.Clone()));
         }
     }
 }

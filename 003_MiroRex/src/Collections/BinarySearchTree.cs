@@ -14,14 +14,13 @@ namespace MiroRex.Collections
 
         public BinarySearchTree()
         {
-            // Comparer.Default is handed the nodes themselves, so with it the node type would have
-            // to implement IComparable; pass a comparer that reads Element otherwise.
-            _Initialize(null, Comparer.Default);
+            // Without a comparer the nodes are ordered by Comparer.Default on their Elements.
+            _Initialize(null, new ElementComparer());
         }
 
         public BinarySearchTree(BinaryNode rootNode)
         {
-            _Initialize(rootNode, Comparer.Default);
+            _Initialize(rootNode, new ElementComparer());
         }
 
         public BinarySearchTree(IComparer comparer)
@@ -236,6 +235,18 @@ namespace MiroRex.Collections
         void _TraversePostOrder(BinaryNode rootNode)
         {
 
+        }
+
+        /// <summary>
+        /// Compares two nodes by their Elements with Comparer.Default, since the nodes themselves
+        /// do not implement IComparable.
+        /// </summary>
+        sealed class ElementComparer : IComparer
+        {
+            public int Compare(object x, object y)
+            {
+                return Comparer.Default.Compare(((BinaryNode)x).Element, ((BinaryNode)y).Element);
+            }
         }
     }
 }

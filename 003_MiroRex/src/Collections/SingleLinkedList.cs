@@ -97,8 +97,8 @@ namespace MiroRex.Collections
             {
                 if(index >= 0 && index < _size)
                 {
-                    // Null is refused here, yet Add and Insert accept it; a stored null makes
-                    // Equals, GetHashCode, Contains and Remove throw when they reach it.
+                    // Null is refused here, yet Add and Insert accept it; the searches and
+                    // comparisons treat a stored null as equal only to null.
                     if(value == null)
                     {
                         throw new ArgumentNullException();
@@ -210,7 +210,7 @@ namespace MiroRex.Collections
             // squared).
             for(int i = 0; i < _size; i++)
             {
-                if(!this[i].Equals(list[i]))
+                if(!object.Equals(this[i], list[i]))
                 {
                     return false;
                 }
@@ -227,7 +227,7 @@ namespace MiroRex.Collections
             {
                 // Order-sensitive: for items hashing to 1 and 2 the result is 11*1+2=13, while 2
                 // then 1 gives 23.
-                hashCode = 11 * hashCode + cur.Element.GetHashCode();
+                hashCode = 11 * hashCode + (cur.Element == null ? 0 : cur.Element.GetHashCode());
             }
 
             return hashCode;
@@ -254,9 +254,15 @@ namespace MiroRex.Collections
 
         public virtual void Insert(int index, object element)
         {
-            // An index equal to Count is rejected, so appending must go through Add or AddLast.
-            if(index >= 0 && index < _size)
+            // An index equal to Count appends, also on an empty list.
+            if(index >= 0 && index <= _size)
             {
+                if(index == _size) // insert at the end
+                {
+                    AddLast(element);
+                    return;
+                }
+
                 _size++;
 
                 if(index == 0) // insert in front
@@ -289,7 +295,7 @@ namespace MiroRex.Collections
             SingleNode cur = _head, prev = null;
 
             // Removes only the first match, compared with Equals on the stored item.
-            while(cur != null && !cur.Element.Equals(element))
+            while(cur != null && !object.Equals(cur.Element, element))
             {
                 prev = cur;
                 cur = cur.Next;
@@ -458,7 +464,7 @@ namespace MiroRex.Collections
 
             for(SingleNode tempNode = _head; tempNode != null; tempNode = tempNode.Next)
             {
-                if(tempNode.Element.Equals(element))
+                if(object.Equals(tempNode.Element, element))
                 {
                     return true;
                 }
@@ -507,7 +513,7 @@ namespace MiroRex.Collections
 
             while(count-- > 0)
             {
-                if(tempNode.Element.Equals(element))
+                if(object.Equals(tempNode.Element, element))
                 {
                     // start doubles as the running position, so it holds the index of the match.
                     return start;
@@ -521,8 +527,8 @@ namespace MiroRex.Collections
         }
 
         /// <summary>
-        /// Swaps elements pairwise through the indexer instead of relinking nodes, which costs O(n
-        /// squared) on a linked list.
+        /// Swaps elements pairwise instead of relinking nodes, walking from the head for each,
+        /// which costs O(n squared) on a linked list.
         /// </summary>
         public virtual void Reverse()
         {
@@ -584,8 +590,7 @@ namespace MiroRex.Collections
 
             if(_head != null && _size > 1)
             {
-                // Sorts by swapping elements through the indexer, so node links and _tail are
-                // untouched.
+                // Sorts by swapping the elements of nodes, so node links and _tail are untouched.
                 _Sort(comparer, 0, _size - 1);
             }
         }
@@ -619,9 +624,16 @@ namespace MiroRex.Collections
         {
             if(_head != null && lhs >= 0 && lhs < _size && rhs >= 0 && rhs < _size)
             {
-                object temp = this[lhs];
-                this[lhs] = this[rhs];
-                this[rhs] = temp;
+                // The nodes are reached directly, not through the indexer, whose setter refuses
+                // the null items that Add accepts.
+                SingleNode left = _head, right = _head;
+
+                for(int i = 0; i < lhs; i++) left = left.Next;
+                for(int i = 0; i < rhs; i++) right = right.Next;
+
+                object temp = left.Element;
+                left.Element = right.Element;
+                right.Element = temp;
             }
         }
 
@@ -796,6 +808,17 @@ namespace MiroRex.Collections
                 get
                 {
                     return true;
+                }
+            }
+
+            /// <summary>
+            /// The wrapped list's lock, which every call of the wrapper takes.
+            /// </summary>
+            public override object SyncRoot
+            {
+                get
+                {
+                    return _syncRoot;
                 }
             }
 

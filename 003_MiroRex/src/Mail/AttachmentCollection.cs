@@ -176,9 +176,9 @@ namespace MiroRex.Mail {
 		/// Inserts an item into the collection
 		/// </summary>
 		public virtual void Insert(int index, Attachment item) {
-			// Accepted indexes run from 0 to size - 1, so Insert cannot place an item at the end.
-			// Add covers that case. On an empty collection every index is rejected.
-			if (index < 0 || index >= size) {
+			// Accepted indexes run from 0 to size; size places the item at the end, also on an
+			// empty collection.
+			if (index < 0 || index > size) {
 				throw new ArgumentOutOfRangeException();
 			}
 			// This uses the same growth rule as Add, applied before the shift so there is room for
@@ -212,8 +212,8 @@ namespace MiroRex.Mail {
 		/// Determines if the collection contains a particular item
 		/// </summary>
 		public virtual bool Contains(Attachment item) {
-			// The search covers the whole backing array rather than only the first size slots.
-			return ((IList)items).Contains(item);
+			// The search covers only the first size slots, not the spare slots of the backing array.
+			return IndexOf(item) != -1;
 		}
 
 		/// <summary>
@@ -230,9 +230,8 @@ namespace MiroRex.Mail {
 		/// within the collection, starting at startIndex
 		/// </summary>
 		public virtual int IndexOf(Attachment item, int startIndex) {
-			// The count passed on is size, not size - startIndex, so Array.IndexOf throws for any
-			// startIndex greater than 0 when the collection holds items.
-			return IndexOf(item, startIndex, size);
+			// The count runs from startIndex to the end of the used slots.
+			return IndexOf(item, startIndex, size - startIndex);
 		}
 
 		/// <summary>
@@ -311,9 +310,8 @@ namespace MiroRex.Mail {
 		/// count items, using the given comparer
 		/// </summary>
 		public virtual void Sort(IComparer comparer, int index, int count) {
-			// On an empty collection every index fails this check, so even the whole-collection
-			// Sort overloads throw.
-			if (index < 0 || index >= size || count < 0) {
+			// index may equal size for an empty range, so sorting an empty collection does nothing.
+			if (index < 0 || index > size || count < 0) {
 				throw new ArgumentOutOfRangeException();
 			}
 			// The range must end within the used slots. For example, with size 5 and index 3,
@@ -763,9 +761,9 @@ namespace MiroRex.Mail {
 					int result;
 	
 					lock (attachmentCollection.SyncRoot) {
-						// Reads the field directly, so a wrapped wrapper reports its own unused
-						// base size rather than the inner count.
-						result = attachmentCollection.size;
+						// Reads Count, not the field, so a wrapped wrapper reports the count of
+						// the collection it wraps.
+						result = attachmentCollection.Count;
 					}
 					return result;
 				}
@@ -776,7 +774,7 @@ namespace MiroRex.Mail {
 					int result;
 
 					lock (attachmentCollection.SyncRoot) {
-						result = attachmentCollection.capacity;
+						result = attachmentCollection.Capacity;
 					}
 					return result;
 				}
@@ -898,23 +896,23 @@ namespace MiroRex.Mail {
 			}
 
 			public override void Reverse() {
-				attachmentCollection.Reverse();
+				throw new NotSupportedException();
 			}
 
 			public override void Reverse(int index, int count) {
-				attachmentCollection.Reverse(index, count);
+				throw new NotSupportedException();
 			}
 	
 			public override void Sort() {
-				attachmentCollection.Sort();
+				throw new NotSupportedException();
 			}
 			
 			public override void Sort(IComparer comparer) {
-				attachmentCollection.Sort(comparer);
+				throw new NotSupportedException();
 			}
 			
 			public override void Sort(IComparer comparer, int index, int count) {
-				attachmentCollection.Sort(comparer, index, count);
+				throw new NotSupportedException();
 			}
 
 			public override void Clear() {
@@ -958,13 +956,13 @@ namespace MiroRex.Mail {
 	
 			public override int Count { 
 				get { 
-					return attachmentCollection.size;
+					return attachmentCollection.Count;
 				}
 			}
 
 			public override int Capacity {
 				get { 
-					return attachmentCollection.capacity;
+					return attachmentCollection.Capacity;
 				}
 			}
 
@@ -1142,13 +1140,13 @@ namespace MiroRex.Mail {
 	
 			public override int Count { 
 				get { 
-					return attachmentCollection.size;
+					return attachmentCollection.Count;
 				}
 			}
 	
 			public override int Capacity {
 				get { 
-					return attachmentCollection.capacity;
+					return attachmentCollection.Capacity;
 				}
 			}
 	

@@ -390,9 +390,9 @@ namespace MiroRex.Mail
 
                     lock (emailAddressCollection.SyncRoot)
                     {
-                        // This reads the private size field of the wrapped instance directly,
-                        // which is allowed because the wrapper is nested in the same class.
-                        count = emailAddressCollection.size;
+                        // Count, not the size field, so a wrapped read-only or fixed-size wrapper
+                        // reports the count of the collection it wraps.
+                        count = emailAddressCollection.Count;
                     }
 
                     return count;
@@ -407,7 +407,7 @@ namespace MiroRex.Mail
 
                     lock (emailAddressCollection.SyncRoot)
                     {
-                        capacity = emailAddressCollection.capacity;
+                        capacity = emailAddressCollection.Capacity;
                     }
 
                     return capacity;
@@ -455,8 +455,8 @@ namespace MiroRex.Mail
 
         /// <summary>
         /// This wrapper throws NotSupportedException from the indexer setter and from every member
-        /// that adds, removes, inserts or clears. Reads are forwarded to the wrapped collection, so
-        /// they see its later changes.
+        /// that adds, removes, inserts, reorders or clears. Reads are forwarded to the wrapped
+        /// collection, so they see its later changes.
         /// </summary>
         [Serializable(), CLSCompliant(true)]
         private sealed class ReadOnlyEmailAddressCollection : EmailAddressCollection
@@ -567,29 +567,28 @@ namespace MiroRex.Mail
 
             public override void Reverse()
             {
-                emailAddressCollection.Reverse();
+                throw new NotSupportedException();
             }
 
             public override void Reverse(int index, int count)
             {
-                emailAddressCollection.Reverse(index, count);
+                throw new NotSupportedException();
             }
 
             public override void Sort()
             {
-                emailAddressCollection.Sort();
+                throw new NotSupportedException();
             }
 
             public override void Sort(IComparer comparer)
             {
-                emailAddressCollection.Sort(comparer);
+                throw new NotSupportedException();
             }
 
             public override void Sort(IComparer comparer, int index,
               int count)
             {
-                emailAddressCollection.Sort(comparer, index,
-                  count);
+                throw new NotSupportedException();
             }
 
             public override void Clear()
@@ -653,7 +652,7 @@ namespace MiroRex.Mail
             {
                 get
                 {
-                    return emailAddressCollection.size;
+                    return emailAddressCollection.Count;
                 }
             }
 
@@ -661,7 +660,7 @@ namespace MiroRex.Mail
             {
                 get
                 {
-                    return emailAddressCollection.capacity;
+                    return emailAddressCollection.Capacity;
                 }
             }
 
@@ -897,7 +896,7 @@ namespace MiroRex.Mail
             {
                 get
                 {
-                    return emailAddressCollection.size;
+                    return emailAddressCollection.Count;
                 }
             }
 
@@ -905,7 +904,7 @@ namespace MiroRex.Mail
             {
                 get
                 {
-                    return emailAddressCollection.capacity;
+                    return emailAddressCollection.Capacity;
                 }
             }
 
@@ -1179,9 +1178,8 @@ namespace MiroRex.Mail
         /// <param name="item">An EmailAddress to insert</param>
         public virtual void Insert(int index, EmailAddress item)
         {
-            // Only the position of an existing element is accepted, so an index equal to Count is
-            // rejected and an empty collection rejects every Insert. Appending goes through Add.
-            if (index < 0 || index >= size)
+            // An index equal to Count appends, so Insert also works on an empty collection.
+            if (index < 0 || index > size)
                 throw new ArgumentOutOfRangeException();
 
             if (size == this.items.Length)
@@ -1223,9 +1221,10 @@ namespace MiroRex.Mail
         /// <returns>bool</returns>
         public virtual bool Contains(EmailAddress item)
         {
-            // IList.Contains compares with Equals. EmailAddress does not override Equals, so this
-            // is reference identity: a different object with the same address text is not found.
-            return ((IList)items).Contains(item);
+            // IndexOf searches only the elements, not the spare slots, and compares with Equals.
+            // EmailAddress does not override Equals, so this is reference identity: a different
+            // object with the same address text is not found.
+            return IndexOf(item) != -1;
         }
 
         /// <summary>
@@ -1408,9 +1407,9 @@ namespace MiroRex.Mail
         public virtual void Sort(IComparer comparer, int index,
           int count)
         {
-            // index must name an existing element, so every Sort call, including Sort() on an
-            // empty collection, throws ArgumentOutOfRangeException when Count is 0.
-            if (index < 0 || index >= size || count < 0)
+            // index may equal Count for an empty range, so Sort() on an empty collection does
+            // nothing.
+            if (index < 0 || index > size || count < 0)
                 throw new ArgumentOutOfRangeException();
 
             // The range must end within the elements present. For size 5, index 3 with count 3

@@ -207,9 +207,8 @@ namespace MiroRex.Mail
 		/// <returns>Nothing.</returns>
 		public virtual void Insert(int index, SmtpServer item) 
 		{
-			// An index equal to size throws here, so Insert cannot append at the end and cannot be
-			// used on an empty collection; Add is the only way to append.
-			if (index < 0 || index >= size) 
+			// An index equal to size appends at the end, also on an empty collection.
+			if (index < 0 || index > size) 
 			{ 
 				throw(new ArgumentOutOfRangeException());
 			}
@@ -253,9 +252,8 @@ namespace MiroRex.Mail
 		/// <returns>true if item is found in the SmtpServerCollection; otherwise, false.</returns>
 		public virtual bool Contains(SmtpServer item) 
 		{
-			// This searches the whole backing array, including the spare slots past size, which
-			// hold null.
-			return ((IList)items).Contains(item);
+			// This searches only the live elements, not the spare slots past size, which hold null.
+			return IndexOf(item) != -1;
 		}
 
 		/// <summary>
@@ -383,9 +381,9 @@ namespace MiroRex.Mail
 		/// <returns>Nothing.</returns>
 		public virtual void Sort(IComparer comparer, int index, int count) 
 		{ 
-			// An index equal to size is rejected, so sorting an empty collection with Sort()
-			// throws.
-			if (index < 0 || index >= size || count < 0) 
+			// An index equal to size names an empty range, so sorting an empty collection with
+			// Sort() does nothing.
+			if (index < 0 || index > size || count < 0) 
 			{ 
 				throw(new ArgumentOutOfRangeException());
 			} else if ((size - index) < count) 
@@ -939,10 +937,9 @@ namespace MiroRex.Mail
 					int result;
 					lock (smtpServerCollection.SyncRoot) 
 					{
-						// The wrapped collection's fields are read directly, so a wrapper around
-						// another wrapper reports that wrapper's own base fields rather than the
-						// innermost collection's.
-						result = smtpServerCollection.size;
+						// Count is read rather than the field, so a wrapper around another wrapper
+						// reports the innermost collection's count.
+						result = smtpServerCollection.Count;
 					}
 					return result;
 				}
@@ -955,7 +952,7 @@ namespace MiroRex.Mail
 					int result;
 					lock (smtpServerCollection.SyncRoot) 
 					{
-						result = smtpServerCollection.capacity;
+						result = smtpServerCollection.Capacity;
 					}
 					return result;
 				}
@@ -986,8 +983,8 @@ namespace MiroRex.Mail
 		
 		#region ReadOnlySmtpServerCollection Private Class
 		/// <summary>
-		/// Calls that add, remove, replace or clear throw NotSupportedException; reads are passed
-		/// through to the wrapped collection.
+		/// Calls that add, remove, replace, reorder or clear throw NotSupportedException; reads are
+		/// passed through to the wrapped collection.
 		/// </summary>
 		[Serializable]
 		[CLSCompliant(true)]
@@ -1101,32 +1098,31 @@ namespace MiroRex.Mail
 			}
 		
 			/// <summary>
-			/// Reverse and Sort are passed through, so the order of a read-only collection can
-			/// still change.
+			/// Reverse and Sort throw too, so the order of a read-only collection cannot change.
 			/// </summary>
 			public override void Reverse()
 			{
-				smtpServerCollection.Reverse();
+				throw(new NotSupportedException());
 			}
 
 			public override void Reverse(int index, int count)
 			{
-				smtpServerCollection.Reverse(index, count);
+				throw(new NotSupportedException());
 			}
 		
 			public override void Sort()
 			{
-				smtpServerCollection.Sort();
+				throw(new NotSupportedException());
 			}
 
 			public override void Sort(IComparer comparer)
 			{
-				smtpServerCollection.Sort(comparer);
+				throw(new NotSupportedException());
 			}
 		
 			public override void Sort(IComparer comparer, int index, int count) 
 			{ 
-				smtpServerCollection.Sort(comparer, index, count);
+				throw(new NotSupportedException());
 			}
 
 			public override void Clear()
@@ -1181,12 +1177,12 @@ namespace MiroRex.Mail
 			#region Private Properties
 			public override int Count 
 			{
-				get { return smtpServerCollection.size; }
+				get { return smtpServerCollection.Count; }
 			}
 		
 			public override int Capacity 
 			{
-				get { return smtpServerCollection.capacity; }
+				get { return smtpServerCollection.Capacity; }
 			}
 			
 			public override bool IsReadOnly 
@@ -1404,12 +1400,12 @@ namespace MiroRex.Mail
 			#region Private Properties
 			public override int Count 
 			{
-				get { return smtpServerCollection.size; }
+				get { return smtpServerCollection.Count; }
 			}
 		
 			public override int Capacity 
 			{
-				get { return smtpServerCollection.capacity; }
+				get { return smtpServerCollection.Capacity; }
 			}
 			
 			public override bool IsReadOnly 
