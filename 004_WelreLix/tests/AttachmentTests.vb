@@ -70,6 +70,8 @@ Public Class AttachmentTests
             c = Read(inbox, 0, boxes)
             Assert.Empty(boxes)
             Assert.Equal({"a b.txt", "c.txt", "last.bin"}, Lines(Part(c, "lstFiles")))
+            Part(c, "lstFiles").SelectedIndex = -1
+            Raise(c, "lstFiles_DoubleClick")                    ' no file chosen: nothing happens
             For i As Integer = 0 To 2
                 Dim target As String = Path.Combine(dir, "got" & i)
                 Part(c, "lstFiles").SelectedIndex = i
@@ -87,6 +89,8 @@ Public Class AttachmentTests
             c = Read(inbox, 1, boxes)
             Assert.Equal({"SelbeRen Program Message|The attachments are set to View Once.  You will only be able to open them One Time and they will then be removed from the Message."}, boxes)
             Part(c, "lstFiles").SelectedIndex = 0
+            Modal(Sub() Raise(c, "lstFiles_DoubleClick"), "", Nothing)   ' the save dialog cancelled: the file stays
+            Assert.Equal({"a b.txt", "c.txt"}, Lines(Part(c, "lstFiles")))
             Modal(Sub() Raise(c, "lstFiles_DoubleClick"), "", Path.Combine(dir, "once"), DialogResult.OK, 1)
             Assert.Equal("xxx", File.ReadAllText(Path.Combine(dir, "once")).Substring(0, 3))
             Assert.Equal({"c.txt"}, Lines(Part(c, "lstFiles")))

@@ -37,13 +37,21 @@ Public Class ComposeTests
             Assert.Equal({"admin      (EXTC.admin.SelbeRen)", "bob        (EXTC.bob.SelbeRen)"}, Lines(Part(c, "lstSendTo")))
             Assert.Equal({"No More Users to Send To!"}, Lines(Part(c, "cbUsers")))
             Part(c, "txtSubject").Text = "Options"
-            Part(c, "txtHeaderA").Text = "fstXX"                 ' its context menu's Delete, then Paste at the caret
+            Part(c, "txtHeaderA").Text = "fstXXY"                ' its context menu's Delete, Paste at the caret, Cut
+            Part(c, "txtHeaderA").Select(0, 1)
+            Part(c, "txtHeaderA").SelectionColor = Drawing.Color.Red
             Part(c, "txtHeaderA").Select(3, 2)
             Part(c, "mnuDelete").PerformClick()
             Clipboard.SetText("ir")
             Part(c, "txtHeaderA").Select(1, 0)
             Part(c, "mnuPaste").PerformClick()
-            Assert.Equal("first", Part(c, "txtHeaderA").Text)
+            Part(c, "mnuCopy").PerformClick()                   ' nothing selected
+            Part(c, "mnuCut").PerformClick()
+            Part(c, "txtHeaderA").Select(5, 1)
+            Part(c, "mnuCut").PerformClick()
+            Assert.Equal({"first", "Y"}, {Part(c, "txtHeaderA").Text, Clipboard.GetText()})
+            Part(c, "txtHeaderA").Select(0, 1)
+            Assert.Equal(Drawing.Color.Red, Part(c, "txtHeaderA").SelectionColor)   ' the section keeps its colours
             Part(c, "txtHeaderB").Text = "it's second"
             Part(c, "txtHeaderB").SelectAll()
             Part(c, "btnBoldB").PerformClick()

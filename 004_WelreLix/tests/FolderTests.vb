@@ -54,6 +54,12 @@ Public Class FolderTests
             Assert.Empty(Click(f, "btnAddSub", "Reports"))
             Assert.Empty(Click(f, "btnAddSub", "Plans"))
             Assert.Contains("You must first remove all Sub Folders", Click(f, "btnRemoveFolder").Single())
+            Assert.Empty(Click(f, "btnAddFolder", "Home"))
+            Tree(f).SelectedNode = Tree(f).Nodes(0).Nodes(1)    ' a sub-folder (Plans): a new one goes beside it
+            Assert.Empty(Click(f, "btnAddSub", "Q1"))
+            Assert.Contains("You must first remove all Sub Folders", Click(f, "btnRemoveFolder").Single())
+            Tree(f).SelectedNode = Tree(f).Nodes(1)
+            Assert.Empty(Click(f, "btnRemoveFolder"))
             f.Close()
         Finally
             f.Dispose()
@@ -63,10 +69,10 @@ Public Class FolderTests
         Try
             Dim work As TreeNode = Tree(f).Nodes.Cast(Of TreeNode)().Single()
             Assert.Equal("Work", work.Text)
-            Assert.Equal({"Reports", "Plans"}, work.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+            Assert.Equal({"Reports", "Plans", "Q1"}, work.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
             Tree(f).SelectedNode = work
             Click(f, "btnRemoveSub")
-            Assert.Equal(2, work.Nodes.Count)
+            Assert.Equal(3, work.Nodes.Count)
             For Each n As TreeNode In work.Nodes.Cast(Of TreeNode)().ToList()
                 Tree(f).SelectedNode = n
                 Click(f, "btnRemoveSub")

@@ -22,7 +22,8 @@ Public MustInherit Class MailTests
     End Function
 
     ' Runs action, answering each modal dialog it opens: a message box with result (its "caption|text" is returned),
-    ' an input box with input, a file dialog with the path file; then waits (bounded) for boxes message boxes in all.
+    ' an input box with input, a file dialog with the path file (Nothing: Cancel); then waits (bounded) for boxes message
+    ' boxes in all.
     Protected Shared Function Modal(ByVal action As Action, Optional ByVal input As String = "", Optional ByVal file As String = "", Optional ByVal result As DialogResult = DialogResult.OK, Optional ByVal boxes As Integer = 0) As List(Of String)
         Dim seen As New List(Of String)
         Dim done As New HashSet(Of Form)
@@ -38,7 +39,7 @@ Public MustInherit Class MailTests
                                        f.BeginInvoke(New MethodInvoker(Sub() box.DialogResult = result))
                                    ElseIf f.GetType().FullName.Contains("CommonDialog") Then
                                        all.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                                       all.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                                       all.OfType(Of Button)().First(Function(b) If(file Is Nothing, b.Text = "Cancel", b.Text = "Open" OrElse b.Text = "Save")).PerformClick()
                                    ElseIf f.AcceptButton IsNot Nothing AndAlso done.Add(f) Then
                                        all.OfType(Of TextBox)().First().Text = input
                                        f.AcceptButton.PerformClick()
@@ -167,6 +168,7 @@ Public Class MailboxTests
             Assert.False(main.Visible)
             c = Read(inbox, 2)
             Assert.Equal("once", Part(c, "txtSubject").Text)
+            Assert.Equal("2", Part(c, "lblInbox").Text)         ' the two other new messages, counted on opening
             Shut(c)
             Check(inbox, 2)
             Post("admin", "bob", "later")

@@ -1,4 +1,5 @@
-' Outside (Internet) mail from the compose window: addresses checked and listed, sent through MiroRex.Mail to aiosmtpd.
+' Outside (Internet) mail from the compose window: addresses checked and listed, sent through MiroRex.Mail to aiosmtpd;
+' a send that fails says so.
 Imports System.Diagnostics
 Imports System.IO
 Imports System.Net
@@ -59,12 +60,23 @@ Public Class OutsideMailTests
                 Assert.Contains("<A href=""http://" & New Uri(fx.Url).Authority & "/PendingUploads/outside-report.txt"">", mail)
                 Assert.Contains("Section A:  Section text", mail)
                 Assert.DoesNotContain("dave@example.org", mail)
-                ' The asynchronous path: the form's own client reaches the same server.
+                ' SendExternal: the form's own client reaches the same server.
                 Dim g As ComposeMailMessageForm = Compose("admin", "admin1")
                 g.mySMTPs.FromAddress = "DoNotReply@mailhost.example" : g.mySMTPs.ToAddress = "erin@example.com"
-                g.mySMTPs.Subject = "Sent in the background" : g.mySMTPs.Body = "body"
+                g.mySMTPs.Subject = "Sent by SendExternal" : g.mySMTPs.Body = "body"
                 g.SendExternal()
                 Assert.True(smtp.WaitFor("To: <erin@example.com>", 20), smtp.Output)
+                g.Dispose()
+                smtp.Dispose()                                  ' the server gone: each send tells of its failure
+                g = Compose("admin", "admin1")
+                Assert.Empty(fx.CloseBoxes(Sub() LocalServer.Open(g)))
+                external = LocalServer.Find(g, "lstExternal")
+                external.Items.Add("frank@example.com")
+                boxes = fx.CloseBoxes(Sub() CType(LocalServer.Find(g, "btnSend"), Button).PerformClick())
+                Assert.StartsWith("SelbeRen Message|Message Failed to the Following Recipients:", boxes.Single())
+                Assert.Contains("frank@example.com", boxes.Single())
+                g.mySMTPs.FromAddress = "DoNotReply@mailhost.example" : g.mySMTPs.ToAddress = "erin@example.com"
+                Assert.ThrowsAny(Of Exception)(Sub() g.SendExternal())
                 g.Dispose()
             Finally
                 f.Dispose()

@@ -519,8 +519,8 @@ Partial Public Class ComposeMailMessageForm
         Dim objAddressColl As EmailAddressCollection = New EmailAddressCollection()
         Dim intCounter2 As Integer
         intCounter2 = 0
+        Dim intRow As Integer
         Try
-            Dim intRow As Integer
             For intRow = 0 To lstExternal.Items.Count - 1
                 Dim clientSmtp As SmtpClient = New SmtpClient(My.Settings.SmtpServer, My.Settings.SmtpPort)
                 Dim strContent As String = Nothing
@@ -561,12 +561,16 @@ Partial Public Class ComposeMailMessageForm
             Dim strError As String = ex.Message
             Dim intError As Integer = 1
             lblExternal.Visible = False
+            ' The address it failed on and those after it were not sent.
+            For intRow = intRow To lstExternal.Items.Count - 1
+                alSendFail.Add(lstExternal.Items(intRow))
+            Next
         End Try
 
         btnSend.Enabled = True
 
 
-        If intSendOK = lstSendTo.Items.Count Then
+        If intSendOK = lstSendTo.Items.Count And alSendFail.Count = 0 Then
             MessageBox.Show("Message Sent Sucessfully...", "SelbeRen Message", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             Dim strSendFail As String = "Message Failed to the Following Recipients:  " + vbCrLf + vbCrLf

@@ -333,6 +333,7 @@ Partial Public Class ComposeMailMessageForm
         ' intReply = 1 means a received message, where a double-click downloads. Otherwise a
         ' double-click removes an attachment from the draft.
         If intReply = 1 Then
+            If lstFiles.SelectedIndex < 0 Then Exit Sub
             Dim intResponse As DialogResult
             SaveFileDialog1.FileName = lstFiles.Items(lstFiles.SelectedIndex)
             intResponse = SaveFileDialog1.ShowDialog()
@@ -342,7 +343,8 @@ Partial Public Class ComposeMailMessageForm
                 strSelectedFile = Trim(lstFiles.Items(lstFiles.SelectedIndex))
                 DownloadFile()
             End If
-            If intViewOnce = 1 Then
+            ' A cancelled dialog leaves a view-once file in the list, still to be downloaded.
+            If intViewOnce = 1 And intResponse = Windows.Forms.DialogResult.OK Then
                 lstFiles.Items.RemoveAt(lstFiles.SelectedIndex)
             End If
         Else
@@ -494,7 +496,11 @@ Partial Public Class ComposeMailMessageForm
                         End Try
                     Next
                     Try
-                        tvFolders.Nodes(tvFolders.SelectedNode.Index).Nodes.Add(strFolder)
+                        ' Folders are kept two levels deep: with a sub-folder selected the new one goes
+                        ' beside it, under the same root folder.
+                        Dim ndRoot As TreeNode = tvFolders.SelectedNode
+                        If Not ndRoot.Parent Is Nothing Then ndRoot = ndRoot.Parent
+                        ndRoot.Nodes.Add(strFolder)
                     Catch
                     End Try
 
@@ -510,13 +516,16 @@ Partial Public Class ComposeMailMessageForm
     Private Sub btnRemoveFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveFolder.Click
         Try
             If tvFolders.SelectedNode.IsSelected = True Then
-                ' A folder with any descendants cannot be removed here.
-                If tvFolders.Nodes(tvFolders.SelectedNode.Index).GetNodeCount(True) > 0 Then
+                ' The root folder of the selection is removed, as Add Sub adds to it. A folder with
+                ' any descendants cannot be removed here.
+                Dim ndRoot As TreeNode = tvFolders.SelectedNode
+                If Not ndRoot.Parent Is Nothing Then ndRoot = ndRoot.Parent
+                If ndRoot.GetNodeCount(True) > 0 Then
                     MessageBox.Show("Unable to Delete Folder.  You must first remove all Sub Folders.", "SelbeRen Program Message", _
                     MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
                 End If
-                tvFolders.Nodes.RemoveAt(tvFolders.SelectedNode.Index)
+                ndRoot.Remove()
             Else
                 Exit Sub
             End If

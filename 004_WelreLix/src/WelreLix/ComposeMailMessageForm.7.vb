@@ -73,7 +73,7 @@ Partial Public Class ComposeMailMessageForm
     End Function
 
     ''' <summary>
-    ''' Calls the mail web service three times, one after another, and refreshes the alert and count
+    ''' Calls the mail web service four times, one after another, and refreshes the alert and count
     ''' labels. Each call blocks until the service answers. The function has no Return statement, so
     ''' callers always get 0.
     ''' </summary>
@@ -95,6 +95,7 @@ Partial Public Class ComposeMailMessageForm
         ' strUser is lowered in place, not copied. Every later reader of strUser sees the
         ' lower-case value, including the mailbox count request below.
         strUser = strUser.ToLower
+        iNewMailCount = wsDORLAZA.RetrieveMailBoxCounts("SERVICE_KEY_PLACEHOLDER", strAcct, strUser, 0)
         ' intKeepNew is stored before the count is tested, so it is updated even when the count is
         ' zero.
         intKeepNew = iNewMailCount
@@ -132,7 +133,7 @@ Partial Public Class ComposeMailMessageForm
             Me.lblTerror.Text = "SEVERE RISK"
         End If
 
-        ' The count is asked for by account and by the lowered user name, so the service has to
+        ' The counts are asked for by account and by the lowered user name, so the service has to
         ' accept the lower-case form.
         iBoxCount = wsDORLAZA.RetrieveMailBoxCounts("SERVICE_KEY_PLACEHOLDER", strAcct, strUser, 1)
         ' Option Strict Off lets these Integers go straight into Text; they are turned into

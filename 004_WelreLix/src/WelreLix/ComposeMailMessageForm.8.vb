@@ -688,6 +688,8 @@ Partial Public Class ComposeMailMessageForm
     ''' Copy always reads from txtHeaderA, whichever section has focus.
     ''' </summary>
     Private Sub mnuCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCopy.Click
+        ' With nothing selected there is nothing to copy: the clipboard takes no empty text.
+        If txtHeaderA.SelectedText = "" Then Exit Sub
         ' Clearing first means nothing from an earlier copy is left beside the new text.
         Clipboard.Clear()
         Clipboard.SetText(txtHeaderA.SelectedText)
@@ -699,13 +701,11 @@ Partial Public Class ComposeMailMessageForm
     ''' Cut copies the selection and then removes the same range from txtHeaderA only.
     ''' </summary>
     Private Sub mnuCut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCut.Click
+        If txtHeaderA.SelectedText = "" Then Exit Sub
         Clipboard.Clear()
         Clipboard.SetText(txtHeaderA.SelectedText)
-        Dim strNew As String
-        strNew = txtHeaderA.Text
-        ' With no selection the length is 0 and Remove leaves the text unchanged.
-        strNew = strNew.Remove(txtHeaderA.SelectionStart, txtHeaderA.SelectionLength)
-        txtHeaderA.Text = strNew
+        ' Only the selection is replaced, so the rest of the section keeps its colours and fonts.
+        txtHeaderA.SelectedText = ""
     End Sub
 
     Private Sub mnuPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPaste.Click
@@ -715,16 +715,15 @@ Partial Public Class ComposeMailMessageForm
         strNew = txtHeaderA.Text
 
         pos = New Point()
-        ' The clipboard's text goes in at the caret, in place of any selection.
-        strNew = strNew.Remove(txtHeaderA.SelectionStart, txtHeaderA.SelectionLength).Insert(txtHeaderA.SelectionStart, Clipboard.GetText())
-        txtHeaderA.Text = strNew
+        ' The clipboard's text goes in at the caret, in place of any selection; the rest keeps its style.
+        txtHeaderA.SelectedText = Clipboard.GetText()
     End Sub
 
     ''' <summary>
     ''' Delete removes the selection from txtHeaderA, as Cut does, leaving the clipboard alone.
     ''' </summary>
     Private Sub mnuDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDelete.Click
-        txtHeaderA.Text = txtHeaderA.Text.Remove(txtHeaderA.SelectionStart, txtHeaderA.SelectionLength)
+        txtHeaderA.SelectedText = ""
     End Sub
     ''' <summary>
     ''' Returns the character index under a point given in screen coordinates, which PointToClient
@@ -732,8 +731,7 @@ Partial Public Class ComposeMailMessageForm
     ''' </summary>
     Public Function TextBoxCursorPos(ByVal txt As TextBox, ByVal X As Single, ByVal Y As Single) As Long
         Dim pt As New Point(CInt(X), CInt(Y))
-        Dim rtf As RichTextBox = txtHeaderA
-        pt = rtf.PointToClient(pt)
+        pt = txt.PointToClient(pt)
         ' EM_CHARFROMPOS takes the point packed into one value, Y in the high word and X in the
         ' low word; for X = 30 and Y = 12 the value is 12 * 65536 + 30 = 786462.
         Dim pos As Long = SendMessageLong(txt.Handle, EM_CHARFROMPOS, 0, (pt.Y * 65536) + pt.X)

@@ -602,14 +602,15 @@ Partial Public Class ComposeMailMessageForm
     Public Sub SendExternal()
 
         Try
-            ' Any exception is swallowed here, so the caller gets no sign that the send failed.
-            mySMTPs.BeginSend()
+            ' EndSend waits for the send and throws its failure, which goes on to the caller.
+            mySMTPs.EndSend(mySMTPs.BeginSend())
             mySMTPs.Dispose()
         Catch e As Exception
             Dim intError As Integer
             Dim ErrMsg As String
             ErrMsg = e.Message
             intError = 1
+            Throw
         End Try
 
     End Sub
