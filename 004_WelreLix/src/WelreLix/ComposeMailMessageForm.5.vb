@@ -536,10 +536,10 @@ Partial Public Class ComposeMailMessageForm
                 lblExternal.Visible = True
                 lblExternal.Dock = DockStyle.Fill
                 lblExternal.Refresh()
-                clientSmtp.UserName = "sender@mailhost.example"
+                clientSmtp.UserName = My.Settings.SmtpUserName
 
 
-                clientSmtp.Password = "<SMTP_PASSWORD>"
+                clientSmtp.Password = My.Settings.SmtpPassword
                 clientSmtp.BodyFormat = BodyFormat.HTML
 
                 For intCounter2 = 0 To lstFiles.Items.Count - 1
