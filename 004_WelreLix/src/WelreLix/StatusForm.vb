@@ -63,6 +63,11 @@ Namespace WelreLix
 
         Private Sub playSound()
             Dim tb1 As Integer = 0
+            ' Started on a worker thread by timerCheckMail_Tick: the player is used on the form's thread only.
+            If Me.InvokeRequired Then
+                Me.BeginInvoke(New MethodInvoker(AddressOf playSound))
+                Return
+            End If
             Player1.URL = strPlayFile
             Player1.Ctlcontrols.play()
         End Sub
@@ -438,7 +443,17 @@ Namespace WelreLix
             Try
                 theFtpClient.EndConnect(e.AsyncResult)
                 Me.Text = "Connected to SelbeRen..."
-            Catch
+            Catch ex As Exception
+                ' Not connected: no transfer can start. The upload timer tries again; an update cannot go on.
+                If intUploadAttachments > 0 Or intUpdate = 1 Then
+                    TimerCheckUpDown.Start()
+                    MessageBox.Show("The connection failed." & System.Environment.NewLine & ex.Message, _
+                        "Test FTP", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End If
+                If intUpdate = 1 Then
+                    End
+                End If
+                Return
             End Try
             Dim strListValue As String
             Dim strPathName As String
@@ -466,7 +481,6 @@ Namespace WelreLix
                 End If
             Catch ex As Exception
                 TimerCheckUpDown.Start()
-                theFtpClient.RemoteFile.EndUpload(e.AsyncResult)
                 theFtpClient.Disconnect()
                 TimerCheckUpDown.Start()
                 Return
@@ -528,12 +542,20 @@ Namespace WelreLix
             Dim strFileName As String
             Dim ts As wsEmail.DORLAZAWebService
             Dim arrUploadFiles() As String
+            Try
+                theFtpClient.RemoteFile.EndUpload(e.AsyncResult)
+            Catch ex As Exception
+                ' Not uploaded: the files stay pending and the upload timer sends them again.
+                strErr = ex.Message
+                theFtpClient.Disconnect()
+                TimerCheckUpDown.Start()
+                Return
+            End Try
             arrUploadFiles = Directory.GetFiles(Application.StartupPath & "\PendingUploads\")
             If alPendingUploads.Count > 0 Then
                 theFtpClient.RemoteFile.BeginUpload(alPendingUploads.Item(0).ToString.Substring(20), "PendingUploads\" & alPendingUploads.Item(0).ToString.Substring((alPendingUploads.Item(0)).LastIndexOfAny("\/".ToCharArray()) + 1))
                 alPendingUploads.RemoveAt(0)
-            End If
-            If alPendingUploads.Count = 0 Then
+            ElseIf alPendingUploads.Count = 0 Then
                 Try
                     If intdoonce = 0 Then
                         intdoonce = 1
@@ -603,8 +625,7 @@ Namespace WelreLix
                     Dim strfile As String = alPendingDownloads.Item(0).ToString.Substring((alPendingDownloads.Item(0).ToString.LastIndexOf("\")) + 1)
                     theFtpClient.RemoteFile.BeginDownload("PendingUploads\" & strfile, "Downloads\" & strfile)
                     alPendingDownloads.RemoveAt(0)
-                End If
-                If alPendingDownloads.Count = 0 Then
+                ElseIf alPendingDownloads.Count = 0 Then
                     Dim arrUploadFiles() As String
                     If intonce = 0 Then
                         ts = New wsEmail.DORLAZAWebService
