@@ -27,14 +27,20 @@ Public Class ErrorReportTests
         ' The mail service answers nowhere (a closed loopback port, not through the proxy); the report goes on.
         Dim closed As New Sockets.TcpListener(IPAddress.Loopback, 0)
         closed.Start()
-        fx.SetSetting("WelreLix_wsEmail_GetCustomer", "http://127.0.0.1:" & CType(closed.LocalEndpoint, IPEndPoint).Port & "/x.asmx")
+        Dim nowhere As String = "http://127.0.0.1:" & CType(closed.LocalEndpoint, IPEndPoint).Port & "/"
+        fx.SetSetting("WelreLix_wsEmail_GetCustomer", nowhere & "x.asmx")
         closed.Stop()
         WebRequest.DefaultWebProxy = New WebProxy(fx.Url, True)
         Try
-            Dim boxes As List(Of String) = fx.CloseBoxes(Sub() GetType(SelbeRen_Email.SignonPage).GetMethod("checksignon", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(page, New Object() {"1111111111", "admin", "admin1"}))
+            Dim signOn As Action = Sub() GetType(SelbeRen_Email.SignonPage).GetMethod("checksignon", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(page, New Object() {"1111111111", "admin", "admin1"})
+            Dim boxes As List(Of String) = fx.CloseBoxes(signOn)
             Assert.StartsWith("SoundBytes Enterprise Error Message|The following Error Occured while attempting to access the Database:", boxes.Single())
             Assert.Contains("To: support@mail.example" & vbCrLf & "Subject: SoundBytes Enterprise Unanticipated Error Notification", Mail)
             Assert.Contains("This error occured in:  SignonPage Module:  Int32 checksignon(", Mail)
+            Assert.DoesNotContain(Application.OpenForms.Cast(Of Form)(), Function(f) TypeOf f Is WelreLix.SoundBytesMessageForm)
+            ' The report cannot be sent either: the box is shown all the same, the wait form goes, nothing escapes.
+            WebRequest.DefaultWebProxy = New WebProxy(nowhere, True)
+            Assert.StartsWith("SoundBytes Enterprise Error Message|The following Error Occured", fx.CloseBoxes(signOn).Single())
             Assert.DoesNotContain(Application.OpenForms.Cast(Of Form)(), Function(f) TypeOf f Is WelreLix.SoundBytesMessageForm)
         Finally
             WebRequest.DefaultWebProxy = proxy
@@ -52,6 +58,12 @@ Public Class ErrorReportTests
             Assert.Equal(1, result)
         End Try
         Assert.Equal(before, Mail)
+        ' The wait form shows its message (centred in its label).
+        Using wait As New WelreLix.SoundBytesMessageForm()
+            wait.Show()
+            Dim label As Drawing.Rectangle = wait.Controls("lblMessage").Bounds
+            Assert.True(wait.ClientRectangle.Contains(label.Left + label.Width \ 2, label.Top + label.Height \ 2), wait.ClientRectangle.ToString())
+        End Using
     End Sub
 
     <Fact>

@@ -45,6 +45,10 @@ Public Class HandleEventsTests
             boxes(4).Text = "1/2"
             Assert.Equal("TransAll Error Message|Invalid Date!!! Please Re-Enter", fx.CloseBoxes(Sub() LocalServer.Raise(boxes(4), "OnLeave")).Single())
             Assert.Equal("", boxes(4).Text)
+            ' So is one that is no date.
+            boxes(4).Text = "99/99/9999"
+            Assert.Equal("TransAll Error Message|Invalid Date!!! Please Re-Enter!!!", fx.CloseBoxes(Sub() LocalServer.Raise(boxes(4), "OnLeave")).Single())
+            Assert.Equal("", boxes(4).Text)
         End Using
     End Sub
 End Class

@@ -59,6 +59,9 @@ Public Class UserAdminTests
             Assert.Equal("new1", CType(main.frmStatus, StatusForm).strPassword)
             Assert.Equal({Caption & "Your Password has been changed."}, Answer(change, "new1", "new2", "new2"))
             Assert.True(Service().VerifyLogin("test", "1111111111", "pwuser", "new2"))
+            ' Blank (or cancelled) new password prompts change nothing.
+            Assert.Equal({Caption & "Passwords do not match!!!"}, Answer(change, "new2", "", ""))
+            Assert.Equal("new2", main.strPassword)
         Finally
             If main IsNot Nothing Then Shut(main, main.frmStatus)
             Drop("pwuser")

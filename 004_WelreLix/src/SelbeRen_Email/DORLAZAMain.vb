@@ -333,7 +333,8 @@ Public Class DORLAZAMain
             NewPassword = InputBox("Please Enter Your New Password:", "SelbeRen Program Message")
             ConfirmPassword = InputBox("Please Confirm Your New Password:", "SelbeRen Program Message")
 
-            If String.Compare(Trim(NewPassword), Trim(ConfirmPassword)) = 0 Then
+            ' Cancelled or blank prompts are no new password.
+            If Trim(NewPassword) <> "" And String.Compare(Trim(NewPassword), Trim(ConfirmPassword)) = 0 Then
 
                 Mail = New wsEmail.DORLAZAWebService
                 If Mail.ChangePassword("YOUR_SERVICE_KEY", Me.strAcct, Me.strUser, Me.strPassword, ConfirmPassword) = True Then

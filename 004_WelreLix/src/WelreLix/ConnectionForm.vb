@@ -64,8 +64,9 @@ Public Class ConnectionForm
         port = 0
 
         Try
-            ' Text that is not an Int32, for example "abc" or "99999999999", lands in the Catch.
+            ' Text that is not a positive Int32, for example "abc", "0" or "99999999999", lands in the Catch.
             port = Integer.Parse(Me.textBoxPort.Text)
+            If port <= 0 Then Throw New FormatException()
 
         Catch
             MessageBox.Show("The port number must be a positive integer. " + _

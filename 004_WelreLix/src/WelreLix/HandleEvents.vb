@@ -141,8 +141,8 @@ errorhandler:
         Select Case Err.Number
 
             ' Both Invalid Date branches clear the box and return focus, so the user has to enter
-            ' the date again.
-            Case 5
+            ' the date again. CDate raises 13 for text it cannot read as a date.
+            Case 5, 13
                 MsgBox("Invalid Date!!! Please Re-Enter!!!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "TransAll Error Message")
                 sender.Focus()
                 sender.Text = ""

@@ -186,7 +186,12 @@ Public Class SoundBytesErrorClass
         Dim emailService As New BriravelEmail.BriravelEmail
         Dim bSuccess As Boolean
 
-        bSuccess = emailService.Send(myEMail.ToAddress, myEMail.Subject, myEMail.Message)
+        Try
+            bSuccess = emailService.Send(myEMail.ToAddress, myEMail.Subject, myEMail.Message)
+        Catch
+            ' Not sent (the error being reported may be the network's): the caller goes on as after a send.
+            bSuccess = False
+        End Try
 
         objMessage.Close()
 

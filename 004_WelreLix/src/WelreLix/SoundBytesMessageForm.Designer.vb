@@ -48,7 +48,7 @@ Namespace WelreLix
             '' 
             Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
             Me.BackColor = System.Drawing.SystemColors.ActiveCaption
-            Me.ClientSize = New System.Drawing.Size(376, 4)
+            Me.ClientSize = New System.Drawing.Size(376, 88)
             Me.ControlBox = False
             Me.Controls.Add(Me.lblMessage)
             Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
