@@ -876,7 +876,7 @@ namespace MiroRex.Mail
          {
             using ( FileStream fileStream = new FileStream ( source, FileMode.Open, FileAccess.Read, FileShare.None ) )
             {
-               smtpClient = new SoapFormatter () { Binder = new LibraryTypeBinder () }.Deserialize ( fileStream ) as ISmtpClient;
+               smtpClient = LibraryTypeBinder.NewFormatter ().Deserialize ( fileStream ) as ISmtpClient;
             }
          }
          else
@@ -889,7 +889,7 @@ namespace MiroRex.Mail
                memStream.Write ( buffer, 0, buffer.Length );
                memStream.Seek ( 0, SeekOrigin.Begin );
 
-               smtpClient = new SoapFormatter () { Binder = new LibraryTypeBinder () }.Deserialize ( memStream ) as ISmtpClient;
+               smtpClient = LibraryTypeBinder.NewFormatter ().Deserialize ( memStream ) as ISmtpClient;
             }
             finally
             {
@@ -945,7 +945,7 @@ namespace MiroRex.Mail
          {
             using ( FileStream fileStream = new FileStream ( source, FileMode.Open, FileAccess.Read, FileShare.None ) )
             {
-               emailMessage = new SoapFormatter () { Binder = new LibraryTypeBinder () }.Deserialize ( fileStream ) as IEmailMessage;
+               emailMessage = LibraryTypeBinder.NewFormatter ().Deserialize ( fileStream ) as IEmailMessage;
             }
          }
          else
@@ -958,7 +958,7 @@ namespace MiroRex.Mail
                memStream.Write ( buffer, 0, buffer.Length );
                memStream.Seek ( 0, SeekOrigin.Begin );
 
-               emailMessage = new SoapFormatter () { Binder = new LibraryTypeBinder () }.Deserialize ( memStream ) as IEmailMessage;
+               emailMessage = LibraryTypeBinder.NewFormatter ().Deserialize ( memStream ) as IEmailMessage;
             }
             finally
             {
@@ -1015,7 +1015,7 @@ namespace MiroRex.Mail
          {
             using ( FileStream fileStream = new FileStream ( source, FileMode.Open, FileAccess.Read, FileShare.None ) )
             {
-               connectionArgs = new SoapFormatter () { Binder = new LibraryTypeBinder () }.Deserialize ( fileStream ) as IConnectionArgs;
+               connectionArgs = LibraryTypeBinder.NewFormatter ().Deserialize ( fileStream ) as IConnectionArgs;
             }
          }
          else
@@ -1028,7 +1028,7 @@ namespace MiroRex.Mail
                memStream.Write ( buffer, 0, buffer.Length );
                memStream.Seek ( 0, SeekOrigin.Begin );
 
-               connectionArgs = new SoapFormatter () { Binder = new LibraryTypeBinder () }.Deserialize ( memStream ) as IConnectionArgs;
+               connectionArgs = LibraryTypeBinder.NewFormatter ().Deserialize ( memStream ) as IConnectionArgs;
             }
             finally
             {
@@ -1078,6 +1078,14 @@ namespace MiroRex.Mail
       /// </summary>
       sealed class LibraryTypeBinder : SerializationBinder
       {
+         /// <summary>
+         /// The SoapFormatter every deserialize method reads with.
+         /// </summary>
+         internal static SoapFormatter NewFormatter ()
+         {
+            return new SoapFormatter () { Binder = new LibraryTypeBinder () };
+         }
+
          public override Type BindToType ( string assemblyName, string typeName )
          {
             Type type = Type.GetType ( typeName + ", " + assemblyName, false );
