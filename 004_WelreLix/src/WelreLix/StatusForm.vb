@@ -555,7 +555,7 @@ Namespace WelreLix
             If alPendingUploads.Count > 0 Then
                 theFtpClient.RemoteFile.BeginUpload(alPendingUploads.Item(0).ToString.Substring(20), "PendingUploads\" & alPendingUploads.Item(0).ToString.Substring((alPendingUploads.Item(0)).LastIndexOfAny("\/".ToCharArray()) + 1))
                 alPendingUploads.RemoveAt(0)
-            ElseIf alPendingUploads.Count = 0 Then
+            Else
                 Try
                     If intdoonce = 0 Then
                         intdoonce = 1
@@ -625,7 +625,7 @@ Namespace WelreLix
                     Dim strfile As String = alPendingDownloads.Item(0).ToString.Substring((alPendingDownloads.Item(0).ToString.LastIndexOf("\")) + 1)
                     theFtpClient.RemoteFile.BeginDownload("PendingUploads\" & strfile, "Downloads\" & strfile)
                     alPendingDownloads.RemoveAt(0)
-                ElseIf alPendingDownloads.Count = 0 Then
+                Else
                     Dim arrUploadFiles() As String
                     If intonce = 0 Then
                         ts = New wsEmail.DORLAZAWebService
