@@ -447,8 +447,7 @@ namespace ComponentSpace.Ftp
 			}
 
 			// The size comes from parsing the server's listing line for this file.
-			DirectoryListItem directoryListItem = DirectoryListParser.ParseDirectoryListItem(ftpClient.RemoteFile.List(fileName));
-			return directoryListItem.Size;
+			return DirectoryListParser.ParseDirectoryListItem(ftpClient.RemoteFile.List(fileName)).Size;
 		}
 
         // Determine the offset at which to resume the download.
@@ -460,8 +459,7 @@ namespace ComponentSpace.Ftp
 				return 0;
 			}
 
-			System.IO.FileInfo fileInfo = new System.IO.FileInfo(fileName);
-			return fileInfo.Length;
+			return new System.IO.FileInfo(fileName).Length;
 		}
 
 		#endregion
