@@ -149,20 +149,20 @@ namespace MiroRex.Mail
 		private static string EncodeAsQuotedPrintable(byte[] inArray)
 		{
 			StringBuilder sb = new StringBuilder();
-			int num;
-			for (num = 0; num < inArray.Length; num++)
+			int byteIndex;
+			for (byteIndex = 0; byteIndex < inArray.Length; byteIndex++)
 			{   
-				if ((((inArray[num] >= 0x21) && (inArray[num] <= 60)) || 
-					((inArray[num] >= 0x3e) && (inArray[num] <= 126))) || 
-					(((inArray[num] == 13) || (inArray[num] == 10)) || 
-					((inArray[num] == 9) || (inArray[num] == 0x20))))
+				if ((((inArray[byteIndex] >= 0x21) && (inArray[byteIndex] <= 60)) || 
+					((inArray[byteIndex] >= 0x3e) && (inArray[byteIndex] <= 126))) || 
+					(((inArray[byteIndex] == 13) || (inArray[byteIndex] == 10)) || 
+					((inArray[byteIndex] == 9) || (inArray[byteIndex] == 0x20))))
 				{
-					sb.Append((char)inArray[num]);
+					sb.Append((char)inArray[byteIndex]);
 				}
 				else
 				{
 					sb.Append("=");
-					sb.Append(inArray[num].ToString("X2"));
+					sb.Append(inArray[byteIndex].ToString("X2"));
 				}
 			}
 			string encodedStr = sb.ToString();     
