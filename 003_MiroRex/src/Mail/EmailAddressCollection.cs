@@ -1485,12 +1485,12 @@ namespace MiroRex.Mail
             // new EmailAddressCollection() allocates a default buffer of length 10, which is
             // replaced right away. The clone keeps the same buffer length, size and growth step,
             // but its elements are the same objects as the source's.
-            EmailAddressCollection item = new EmailAddressCollection();
-            item.size = size;
-            item.capacity = capacity;
-            item.items = new EmailAddress[(uint)items.Length];
-            Array.Copy(items, 0, item.items, 0, size);
-            return item;
+            EmailAddressCollection collection = new EmailAddressCollection();
+            collection.size = size;
+            collection.capacity = capacity;
+            collection.items = new EmailAddress[(uint)items.Length];
+            Array.Copy(items, 0, collection.items, 0, size);
+            return collection;
         }
 
         /// <summary>
