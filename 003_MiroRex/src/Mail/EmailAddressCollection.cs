@@ -1008,7 +1008,7 @@ namespace MiroRex.Mail
                 {
                     // Current reads index - 1 because MoveNext has already advanced index past the
                     // element it accepted.
-                    return (object)this.emailAddressCollection[index - 1];
+                    return this.emailAddressCollection[index - 1];
                 }
             }
         }

@@ -1144,14 +1144,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IConnectionArgs )smtpClient ) [ index ];
+                  return smtpClient [ index ];
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IConnectionArgs )smtpClient ) [ index ]  = value;
+                  smtpClient [ index ]  = value;
                }
             }
          }
@@ -1162,14 +1162,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).FromAddress;
+                  return smtpClient.FromAddress;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).FromAddress  = value;
+                  smtpClient.FromAddress  = value;
                }
             }
          }
@@ -1180,7 +1180,7 @@ namespace MiroRex.Mail
             {
             lock ( smtpClient )
             {
-               return ( ( IEmailMessage )smtpClient ).FromName;
+               return smtpClient.FromName;
             }
 
             }
@@ -1188,7 +1188,7 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).FromName  = value;
+                  smtpClient.FromName  = value;
                }
             }
          }
@@ -1199,14 +1199,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).ToAddress;
+                  return smtpClient.ToAddress;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).ToAddress  = value;
+                  smtpClient.ToAddress  = value;
                }
             }
          }
@@ -1217,14 +1217,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).ToName;
+                  return smtpClient.ToName;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).ToName  = value;
+                  smtpClient.ToName  = value;
                }
             }
          }
@@ -1235,14 +1235,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).Recipients;
+                  return smtpClient.Recipients;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).Recipients  = value;
+                  smtpClient.Recipients  = value;
                }
             }
          }
@@ -1253,14 +1253,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).BccAddresses;
+                  return smtpClient.BccAddresses;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).BccAddresses  = value;
+                  smtpClient.BccAddresses  = value;
                }
             }
          }
@@ -1271,14 +1271,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).CcAddresses;
+                  return smtpClient.CcAddresses;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).CcAddresses  = value;
+                  smtpClient.CcAddresses  = value;
                }
             }
          }
@@ -1289,14 +1289,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).Attachments;
+                  return smtpClient.Attachments;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).Attachments  = value;
+                  smtpClient.Attachments  = value;
                }
             }
          }
@@ -1307,14 +1307,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).Headers;
+                  return smtpClient.Headers;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).Headers  = value;
+                  smtpClient.Headers  = value;
                }
             }
          }
@@ -1325,14 +1325,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).ReturnReceiptTo;
+                  return smtpClient.ReturnReceiptTo;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).ReturnReceiptTo  = value;
+                  smtpClient.ReturnReceiptTo  = value;
                }
             }
          }
@@ -1343,14 +1343,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).Subject;
+                  return smtpClient.Subject;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).Subject  = value;
+                  smtpClient.Subject  = value;
                }
             }
          }
@@ -1361,14 +1361,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).Body;
+                  return smtpClient.Body;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).Body  = value;
+                  smtpClient.Body  = value;
                }
             }
          }
@@ -1379,14 +1379,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).EncryptionKey;
+                  return smtpClient.EncryptionKey;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).EncryptionKey  = value;
+                  smtpClient.EncryptionKey  = value;
                }
             }
          }
@@ -1397,14 +1397,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).BodyEncoding;
+                  return smtpClient.BodyEncoding;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).BodyEncoding  = value;
+                  smtpClient.BodyEncoding  = value;
                }
             }
          }
@@ -1415,14 +1415,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).BodyFormat;
+                  return smtpClient.BodyFormat;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).BodyFormat  = value;
+                  smtpClient.BodyFormat  = value;
                }
             }
          }
@@ -1433,14 +1433,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).BodyType;
+                  return smtpClient.BodyType;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).BodyType  = value;
+                  smtpClient.BodyType  = value;
                }
             }
          }
@@ -1451,14 +1451,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).BodyTransferEncoding;
+                  return smtpClient.BodyTransferEncoding;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).BodyTransferEncoding  = value;
+                  smtpClient.BodyTransferEncoding  = value;
                }
             }
          }
@@ -1469,14 +1469,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).Priority;
+                  return smtpClient.Priority;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).Priority  = value;
+                  smtpClient.Priority  = value;
                }
             }
          }
@@ -1487,14 +1487,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).EncryptMessage;
+                  return smtpClient.EncryptMessage;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).EncryptMessage  = value;
+                  smtpClient.EncryptMessage  = value;
                }
             }
          }
@@ -1505,14 +1505,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IEmailMessage ) smtpClient ).RequestReturnReceipt;
+                  return smtpClient.RequestReturnReceipt;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IEmailMessage ) smtpClient ).RequestReturnReceipt  = value;
+                  smtpClient.RequestReturnReceipt  = value;
                }
             }
          }
@@ -1523,7 +1523,7 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IConnectionArgs ) smtpClient ).Logger;
+                  return smtpClient.Logger;
                }
             }
          }
@@ -1534,14 +1534,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IConnectionArgs ) smtpClient ).SmtpServers;
+                  return smtpClient.SmtpServers;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IConnectionArgs ) smtpClient ).SmtpServers  = value;
+                  smtpClient.SmtpServers  = value;
                }
             }
          }
@@ -1552,14 +1552,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IConnectionArgs ) smtpClient ).UserName;
+                  return smtpClient.UserName;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IConnectionArgs ) smtpClient ).UserName  = value;
+                  smtpClient.UserName  = value;
                }
             }
          }
@@ -1570,14 +1570,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IConnectionArgs ) smtpClient ).Password;
+                  return smtpClient.Password;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IConnectionArgs ) smtpClient ).Password  = value;
+                  smtpClient.Password  = value;
                }
             }
          }
@@ -1588,14 +1588,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IConnectionArgs ) smtpClient ).HostName;
+                  return smtpClient.HostName;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IConnectionArgs ) smtpClient ).HostName  = value;
+                  smtpClient.HostName  = value;
                }
             }
          }
@@ -1606,14 +1606,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IConnectionArgs ) smtpClient ).LogToFileName;
+                  return smtpClient.LogToFileName;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IConnectionArgs ) smtpClient ).LogToFileName  = value;
+                  smtpClient.LogToFileName  = value;
                }
             }
          }
@@ -1624,14 +1624,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IConnectionArgs ) smtpClient ).ExtendedMode;
+                  return smtpClient.ExtendedMode;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IConnectionArgs ) smtpClient ).ExtendedMode  = value;
+                  smtpClient.ExtendedMode  = value;
                }
             }
          }
@@ -1642,14 +1642,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IConnectionArgs ) smtpClient ).InitialMultilineResponse;
+                  return smtpClient.InitialMultilineResponse;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IConnectionArgs ) smtpClient ).InitialMultilineResponse  = value;
+                  smtpClient.InitialMultilineResponse  = value;
                }
             }
          }
@@ -1660,14 +1660,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IConnectionArgs ) smtpClient ).Port;
+                  return smtpClient.Port;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IConnectionArgs ) smtpClient ).Port  = value;
+                  smtpClient.Port  = value;
                }
             }
          }
@@ -1678,14 +1678,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IConnectionArgs ) smtpClient ).Retries;
+                  return smtpClient.Retries;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IConnectionArgs ) smtpClient ).Retries  = value;
+                  smtpClient.Retries  = value;
                }
             }
          }
@@ -1696,14 +1696,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IConnectionArgs ) smtpClient ).ReceiveTimeout;
+                  return smtpClient.ReceiveTimeout;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IConnectionArgs ) smtpClient ).ReceiveTimeout  = value;
+                  smtpClient.ReceiveTimeout  = value;
                }
             }
          }
@@ -1714,14 +1714,14 @@ namespace MiroRex.Mail
             {
                lock ( smtpClient )
                {
-                  return ( ( IConnectionArgs ) smtpClient ).ActiveIndex;
+                  return smtpClient.ActiveIndex;
                }
             }
             set
             {
                lock ( smtpClient )
                {
-                  ( ( IConnectionArgs ) smtpClient ).ActiveIndex  = value;
+                  smtpClient.ActiveIndex  = value;
                }
             }
          }
@@ -1848,7 +1848,7 @@ namespace MiroRex.Mail
          {
             lock ( smtpClient )
             {
-               ( ( IEmailMessage ) smtpClient ).ResetMailMessageState ();
+               smtpClient.ResetMailMessageState ();
             }
          }
 
@@ -1856,7 +1856,7 @@ namespace MiroRex.Mail
          {
             lock ( smtpClient )
             {
-               ( ( IConnectionArgs ) smtpClient ).ResetConnectionArgsState ();
+               smtpClient.ResetConnectionArgsState ();
             }
          }
 
@@ -1864,7 +1864,7 @@ namespace MiroRex.Mail
          {
             lock ( smtpClient )
             {
-               return ( ( System.Collections.IEnumerable ) smtpClient ).GetEnumerator ();
+               return smtpClient.GetEnumerator ();
             }
          }
 
@@ -1872,7 +1872,7 @@ namespace MiroRex.Mail
          {
             lock ( smtpClient )
             {
-               ( ( ISerializable ) smtpClient ).GetObjectData ( info, context );
+               smtpClient.GetObjectData ( info, context );
             }
          }
 
@@ -1991,7 +1991,7 @@ namespace MiroRex.Mail
          {
             lock ( smtpClient )
             {
-               return ( ( ICloneable ) smtpClient ).Clone ();
+               return smtpClient.Clone ();
             }
          }
 
