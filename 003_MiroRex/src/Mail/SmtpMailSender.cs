@@ -43,7 +43,7 @@ namespace MiroRex.Mail
 	}
 
 	/// <summary>
-	/// SmtpConnectionException is thrown when there is unsuccessful attempt to open or close a connection to SMTP server.
+	/// SmtpClientConnectionException is thrown when there is unsuccessful attempt to open or close a connection to SMTP server.
 	/// </summary>
 	[Serializable()]
 	public class SmtpClientConnectionException : SmtpClientException
