@@ -1,4 +1,3 @@
-Imports MiroRex.Data 'ADO.NET
 Imports MiroRex.Mail
 Imports System.IO 'we need this namespace for the file class
 

@@ -14,9 +14,6 @@ Imports System.Drawing.Drawing2D
 Imports System.Drawing.Imaging
 Imports System.Drawing.SystemIcons
 Imports OvalButton
-Imports WelreLix.clsCompression
-
-Imports WelreLix.mdlModule
 
 
 Namespace WelreLix

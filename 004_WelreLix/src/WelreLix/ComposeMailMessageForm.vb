@@ -4,7 +4,6 @@ Imports System.Drawing.Printing
 Imports System.IO.Ports
 Imports MiroRex.Mail
 Imports System.Security.Cryptography
-Imports ComponentSpace.SSH
 Imports MiroRex
 Imports Microsoft.win32
 
