@@ -18,14 +18,14 @@ Partial Public Class ComposeMailMessageForm
             intFontSizeA = intFontSize
             ' The family comes from the box's own Font, not from the selection, so a restyle
             ' always resets the selection to that family.
-            Dim TextFont8Regular As New Font(txtHeaderA.Font.Name, intFontSize, System.Drawing.FontStyle.Regular)
-            Dim TextFont8Underline As New Font(txtHeaderA.Font.Name, intFontSize, System.Drawing.FontStyle.Underline)
-            Dim TextFont8BoldUnderline As New Font(txtHeaderA.Font.Name, intFontSize, System.Drawing.FontStyle.Underline Or System.Drawing.FontStyle.Bold)
-            Dim TextFont8BoldItalicUnderline As New Font(txtHeaderA.Font.Name, intFontSize, System.Drawing.FontStyle.Underline Or System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic)
-            Dim TextFont8Italic As New Font(txtHeaderA.Font.Name, intFontSize, System.Drawing.FontStyle.Italic)
-            Dim TextFont8ItalicUnderline As New Font(txtHeaderA.Font.Name, intFontSize, System.Drawing.FontStyle.Underline Or System.Drawing.FontStyle.Italic)
-            Dim TextFont8Bold As New Font(txtHeaderA.Font.Name, intFontSize, System.Drawing.FontStyle.Bold)
-            Dim TextFont8BoldItalic As New Font(txtHeaderA.Font.Name, intFontSize, System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic)
+            Dim TextFontRegular As New Font(txtHeaderA.Font.Name, intFontSize, System.Drawing.FontStyle.Regular)
+            Dim TextFontUnderline As New Font(txtHeaderA.Font.Name, intFontSize, System.Drawing.FontStyle.Underline)
+            Dim TextFontBoldUnderline As New Font(txtHeaderA.Font.Name, intFontSize, System.Drawing.FontStyle.Underline Or System.Drawing.FontStyle.Bold)
+            Dim TextFontBoldItalicUnderline As New Font(txtHeaderA.Font.Name, intFontSize, System.Drawing.FontStyle.Underline Or System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic)
+            Dim TextFontItalic As New Font(txtHeaderA.Font.Name, intFontSize, System.Drawing.FontStyle.Italic)
+            Dim TextFontItalicUnderline As New Font(txtHeaderA.Font.Name, intFontSize, System.Drawing.FontStyle.Underline Or System.Drawing.FontStyle.Italic)
+            Dim TextFontBold As New Font(txtHeaderA.Font.Name, intFontSize, System.Drawing.FontStyle.Bold)
+            Dim TextFontBoldItalic As New Font(txtHeaderA.Font.Name, intFontSize, System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic)
 
             ' The flags are read as 0 or 1; with any other bold value neither branch runs and the
             ' text keeps its style.
@@ -63,15 +63,15 @@ Partial Public Class ComposeMailMessageForm
                 ' off.
                 If intItalicA = 1 Then
                     If intUnderlineA = 1 Then
-                        txtHeaderA.SelectionFont = TextFont8ItalicUnderline
+                        txtHeaderA.SelectionFont = TextFontItalicUnderline
                     Else
-                        txtHeaderA.SelectionFont = TextFont8Italic
+                        txtHeaderA.SelectionFont = TextFontItalic
                     End If
                 Else
                     If intUnderlineA = 1 Then
-                        txtHeaderA.SelectionFont = TextFont8Underline
+                        txtHeaderA.SelectionFont = TextFontUnderline
                     Else
-                        txtHeaderA.SelectionFont = TextFont8Regular
+                        txtHeaderA.SelectionFont = TextFontRegular
                     End If
                 End If
 
@@ -110,15 +110,15 @@ Partial Public Class ComposeMailMessageForm
                 End Select
                 If intItalicA = 1 Then
                     If intUnderlineA = 1 Then
-                        txtHeaderA.SelectionFont = TextFont8BoldItalicUnderline
+                        txtHeaderA.SelectionFont = TextFontBoldItalicUnderline
                     Else
-                        txtHeaderA.SelectionFont = TextFont8BoldItalic
+                        txtHeaderA.SelectionFont = TextFontBoldItalic
                     End If
                 Else
                     If intUnderlineA = 1 Then
-                        txtHeaderA.SelectionFont = TextFont8BoldUnderline
+                        txtHeaderA.SelectionFont = TextFontBoldUnderline
                     Else
-                        txtHeaderA.SelectionFont = TextFont8Bold
+                        txtHeaderA.SelectionFont = TextFontBold
                     End If
                 End If
 
@@ -131,14 +131,14 @@ Partial Public Class ComposeMailMessageForm
         ' Same steps as section 1, acting on txtHeaderB and the B flags.
         If intItem = 2 Then
             intFontSizeB = intFontSize
-            Dim TextFont8Regular As New Font(txtHeaderB.Font.Name, intFontSize, System.Drawing.FontStyle.Regular)
-            Dim TextFont8Underline As New Font(txtHeaderB.Font.Name, intFontSize, System.Drawing.FontStyle.Underline)
-            Dim TextFont8BoldUnderline As New Font(txtHeaderB.Font.Name, intFontSize, System.Drawing.FontStyle.Underline Or System.Drawing.FontStyle.Bold)
-            Dim TextFont8BoldItalicUnderline As New Font(txtHeaderB.Font.Name, intFontSize, System.Drawing.FontStyle.Underline Or System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic)
-            Dim TextFont8Italic As New Font(txtHeaderB.Font.Name, intFontSize, System.Drawing.FontStyle.Italic)
-            Dim TextFont8ItalicUnderline As New Font(txtHeaderB.Font.Name, intFontSize, System.Drawing.FontStyle.Underline Or System.Drawing.FontStyle.Italic)
-            Dim TextFont8Bold As New Font(txtHeaderB.Font.Name, intFontSize, System.Drawing.FontStyle.Bold)
-            Dim TextFont8BoldItalic As New Font(txtHeaderB.Font.Name, intFontSize, System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic)
+            Dim TextFontRegular As New Font(txtHeaderB.Font.Name, intFontSize, System.Drawing.FontStyle.Regular)
+            Dim TextFontUnderline As New Font(txtHeaderB.Font.Name, intFontSize, System.Drawing.FontStyle.Underline)
+            Dim TextFontBoldUnderline As New Font(txtHeaderB.Font.Name, intFontSize, System.Drawing.FontStyle.Underline Or System.Drawing.FontStyle.Bold)
+            Dim TextFontBoldItalicUnderline As New Font(txtHeaderB.Font.Name, intFontSize, System.Drawing.FontStyle.Underline Or System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic)
+            Dim TextFontItalic As New Font(txtHeaderB.Font.Name, intFontSize, System.Drawing.FontStyle.Italic)
+            Dim TextFontItalicUnderline As New Font(txtHeaderB.Font.Name, intFontSize, System.Drawing.FontStyle.Underline Or System.Drawing.FontStyle.Italic)
+            Dim TextFontBold As New Font(txtHeaderB.Font.Name, intFontSize, System.Drawing.FontStyle.Bold)
+            Dim TextFontBoldItalic As New Font(txtHeaderB.Font.Name, intFontSize, System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic)
 
             If intBoldB = 0 Then
 
@@ -168,15 +168,15 @@ Partial Public Class ComposeMailMessageForm
                 End Select
                 If intItalicB = 1 Then
                     If intUnderlineB = 1 Then
-                        txtHeaderB.SelectionFont = TextFont8ItalicUnderline
+                        txtHeaderB.SelectionFont = TextFontItalicUnderline
                     Else
-                        txtHeaderB.SelectionFont = TextFont8Italic
+                        txtHeaderB.SelectionFont = TextFontItalic
                     End If
                 Else
                     If intUnderlineB = 1 Then
-                        txtHeaderB.SelectionFont = TextFont8Underline
+                        txtHeaderB.SelectionFont = TextFontUnderline
                     Else
-                        txtHeaderB.SelectionFont = TextFont8Regular
+                        txtHeaderB.SelectionFont = TextFontRegular
                     End If
                 End If
 
@@ -212,15 +212,15 @@ Partial Public Class ComposeMailMessageForm
                 End Select
                 If intItalicB = 1 Then
                     If intUnderlineB = 1 Then
-                        txtHeaderB.SelectionFont = TextFont8BoldItalicUnderline
+                        txtHeaderB.SelectionFont = TextFontBoldItalicUnderline
                     Else
-                        txtHeaderB.SelectionFont = TextFont8BoldItalic
+                        txtHeaderB.SelectionFont = TextFontBoldItalic
                     End If
                 Else
                     If intUnderlineB = 1 Then
-                        txtHeaderB.SelectionFont = TextFont8BoldUnderline
+                        txtHeaderB.SelectionFont = TextFontBoldUnderline
                     Else
-                        txtHeaderB.SelectionFont = TextFont8Bold
+                        txtHeaderB.SelectionFont = TextFontBold
                     End If
                 End If
 
@@ -230,14 +230,14 @@ Partial Public Class ComposeMailMessageForm
         ' Same steps as section 1, acting on txtHeaderC and the C flags.
         If intItem = 3 Then
             intFontSizeC = intFontSize
-            Dim TextFont8Regular As New Font(txtHeaderC.Font.Name, intFontSize, System.Drawing.FontStyle.Regular)
-            Dim TextFont8Underline As New Font(txtHeaderC.Font.Name, intFontSize, System.Drawing.FontStyle.Underline)
-            Dim TextFont8BoldUnderline As New Font(txtHeaderC.Font.Name, intFontSize, System.Drawing.FontStyle.Underline Or System.Drawing.FontStyle.Bold)
-            Dim TextFont8BoldItalicUnderline As New Font(txtHeaderC.Font.Name, intFontSize, System.Drawing.FontStyle.Underline Or System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic)
-            Dim TextFont8Italic As New Font(txtHeaderC.Font.Name, intFontSize, System.Drawing.FontStyle.Italic)
-            Dim TextFont8ItalicUnderline As New Font(txtHeaderC.Font.Name, intFontSize, System.Drawing.FontStyle.Underline Or System.Drawing.FontStyle.Italic)
-            Dim TextFont8Bold As New Font(txtHeaderC.Font.Name, intFontSize, System.Drawing.FontStyle.Bold)
-            Dim TextFont8BoldItalic As New Font(txtHeaderC.Font.Name, intFontSize, System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic)
+            Dim TextFontRegular As New Font(txtHeaderC.Font.Name, intFontSize, System.Drawing.FontStyle.Regular)
+            Dim TextFontUnderline As New Font(txtHeaderC.Font.Name, intFontSize, System.Drawing.FontStyle.Underline)
+            Dim TextFontBoldUnderline As New Font(txtHeaderC.Font.Name, intFontSize, System.Drawing.FontStyle.Underline Or System.Drawing.FontStyle.Bold)
+            Dim TextFontBoldItalicUnderline As New Font(txtHeaderC.Font.Name, intFontSize, System.Drawing.FontStyle.Underline Or System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic)
+            Dim TextFontItalic As New Font(txtHeaderC.Font.Name, intFontSize, System.Drawing.FontStyle.Italic)
+            Dim TextFontItalicUnderline As New Font(txtHeaderC.Font.Name, intFontSize, System.Drawing.FontStyle.Underline Or System.Drawing.FontStyle.Italic)
+            Dim TextFontBold As New Font(txtHeaderC.Font.Name, intFontSize, System.Drawing.FontStyle.Bold)
+            Dim TextFontBoldItalic As New Font(txtHeaderC.Font.Name, intFontSize, System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic)
 
             If intBoldC = 0 Then
 
@@ -266,15 +266,15 @@ Partial Public Class ComposeMailMessageForm
                 End Select
                 If intItalicC = 1 Then
                     If intUnderlineC = 1 Then
-                        txtHeaderC.SelectionFont = TextFont8ItalicUnderline
+                        txtHeaderC.SelectionFont = TextFontItalicUnderline
                     Else
-                        txtHeaderC.SelectionFont = TextFont8Italic
+                        txtHeaderC.SelectionFont = TextFontItalic
                     End If
                 Else
                     If intUnderlineC = 1 Then
-                        txtHeaderC.SelectionFont = TextFont8Underline
+                        txtHeaderC.SelectionFont = TextFontUnderline
                     Else
-                        txtHeaderC.SelectionFont = TextFont8Regular
+                        txtHeaderC.SelectionFont = TextFontRegular
                     End If
                 End If
 
@@ -310,15 +310,15 @@ Partial Public Class ComposeMailMessageForm
 
                 If intItalicC = 1 Then
                     If intUnderlineC = 1 Then
-                        txtHeaderC.SelectionFont = TextFont8BoldItalicUnderline
+                        txtHeaderC.SelectionFont = TextFontBoldItalicUnderline
                     Else
-                        txtHeaderC.SelectionFont = TextFont8BoldItalic
+                        txtHeaderC.SelectionFont = TextFontBoldItalic
                     End If
                 Else
                     If intUnderlineC = 1 Then
-                        txtHeaderC.SelectionFont = TextFont8BoldUnderline
+                        txtHeaderC.SelectionFont = TextFontBoldUnderline
                     Else
-                        txtHeaderC.SelectionFont = TextFont8Bold
+                        txtHeaderC.SelectionFont = TextFontBold
                     End If
                 End If
 

@@ -480,11 +480,11 @@ Partial Public Class ComposeMailMessageForm
 
                     End If
                     If intFileAttach > 0 Then
-                        Dim ix As Integer
-                        Dim xi As Integer
-                        For ix = 0 To lstSendTo.Items.Count - 1
-                            For xi = 0 To alStoreFiles.Count - 1
-                                strPendingFile = strPendingFile + (intMsgNum.ToString.PadRight(10) + lstSendTo.Items(ix).ToString.Substring(0, 10) & alStoreFiles.Item(xi) & vbCrLf)
+                        Dim intRecipient As Integer
+                        Dim intStoredFile As Integer
+                        For intRecipient = 0 To lstSendTo.Items.Count - 1
+                            For intStoredFile = 0 To alStoreFiles.Count - 1
+                                strPendingFile = strPendingFile + (intMsgNum.ToString.PadRight(10) + lstSendTo.Items(intRecipient).ToString.Substring(0, 10) & alStoreFiles.Item(intStoredFile) & vbCrLf)
                             Next
                         Next
                         If inti = 0 Then
@@ -585,8 +585,8 @@ Partial Public Class ComposeMailMessageForm
         End If
         If intFormNumber <= 1 Then
             Dim frmPoint As System.Drawing.Point = New System.Drawing.Point()
-            Dim frmStatusWidth As Rectangle = Screen.PrimaryScreen.Bounds
-            frmPoint.X = frmStatusWidth.Width - 270
+            Dim rctScreen As Rectangle = Screen.PrimaryScreen.Bounds
+            frmPoint.X = rctScreen.Width - 270
             frmPoint.Y = 0
             frmStatus.Location = frmPoint
         End If

@@ -40,13 +40,13 @@ Partial Public Class ComposeMailMessageForm
 
             ' The sections are decrypted only on the click after the key box has been shown, when
             ' cb128 is already checked. All three use the same strUnlock.
-            Dim strDH As String = Decrypt(Trim(txtHeaderA.Text), strUnlock)
-            Dim strDF As String = Decrypt(Trim(txtHeaderB.Text), strUnlock)
-            Dim strMM As String = Decrypt(Trim(txtHeaderC.Text), strUnlock)
+            Dim strDecryptA As String = Decrypt(Trim(txtHeaderA.Text), strUnlock)
+            Dim strDecryptB As String = Decrypt(Trim(txtHeaderB.Text), strUnlock)
+            Dim strDecryptC As String = Decrypt(Trim(txtHeaderC.Text), strUnlock)
 
-            txtHeaderA.Text = strDH
-            txtHeaderB.Text = strDF
-            txtHeaderC.Text = strMM
+            txtHeaderA.Text = strDecryptA
+            txtHeaderB.Text = strDecryptB
+            txtHeaderC.Text = strDecryptC
 
             lblDecrypt.Visible = False
             txtDecrypt.Clear()
@@ -62,9 +62,9 @@ Partial Public Class ComposeMailMessageForm
             cb128.Checked = False
             strUnlock = ""
 
-            strDH = ""
-            strDF = ""
-            strMM = ""
+            strDecryptA = ""
+            strDecryptB = ""
+            strDecryptC = ""
 
         Else
 
@@ -405,7 +405,7 @@ Partial Public Class ComposeMailMessageForm
                 Dim Web As New wsEmail.DORLAZAWebService()
                 ' The result of SetMsgStatus is not checked, so the form closes whether or not the
                 ' call succeeded.
-                Dim Boo As Boolean = Web.SetMsgStatus("demo0001", intMsgID, 3)
+                Dim bUpdate As Boolean = Web.SetMsgStatus("demo0001", intMsgID, 3)
 
                 Me.Close()
             End If
@@ -423,7 +423,7 @@ Partial Public Class ComposeMailMessageForm
 
                 Dim Web As New wsEmail.DORLAZAWebService()
 
-                Dim Boo As Boolean = Web.SetMsgStatus("demo0001", intMsgID, 3)
+                Dim bUpdate As Boolean = Web.SetMsgStatus("demo0001", intMsgID, 3)
 
                 Me.Close()
             End If
@@ -440,7 +440,7 @@ Partial Public Class ComposeMailMessageForm
 
         Try
             Dim Web As New wsEmail.DORLAZAWebService()
-            Dim Blah As Boolean = Web.UpdateMessage("demo0001", intMsgID, Trim(txtHeaderA.Text), Trim(txtHeaderB.Text), Trim(txtHeaderC.Text))
+            Dim bUpdate As Boolean = Web.UpdateMessage("demo0001", intMsgID, Trim(txtHeaderA.Text), Trim(txtHeaderB.Text), Trim(txtHeaderC.Text))
 
 
         Catch myException As Exception

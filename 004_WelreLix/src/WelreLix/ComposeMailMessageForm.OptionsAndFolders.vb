@@ -70,15 +70,15 @@ Partial Public Class ComposeMailMessageForm
             ' The sound path goes in strPlayFile rather than being passed in, since the thread
             ' starts playSound with no argument. Set it before Start.
             strPlayFile = Application.StartupPath & "\Sounds\btn128On.mp3"
-            Dim thdOMG2 As New Threading.Thread(AddressOf playSound)
-            thdOMG2.Start()
+            Dim thdSound As New Threading.Thread(AddressOf playSound)
+            thdSound.Start()
         Else
             btn128.StartColor = Color.Magenta
             btn128.EndColor = Color.Blue
             btn128.ForeColor = Color.White
             strPlayFile = Application.StartupPath & "\Sounds\btn128Off.mp3"
-            Dim thdOMG2 As New Threading.Thread(AddressOf playSound)
-            thdOMG2.Start()
+            Dim thdSound As New Threading.Thread(AddressOf playSound)
+            thdSound.Start()
         End If
     End Sub
 
@@ -99,12 +99,12 @@ Partial Public Class ComposeMailMessageForm
         Else
             ' Each header is passed through Encrypt with the typed key. The boxes and the key
             ' field are then locked, so a second key cannot be applied to text already converted.
-            Dim strDecryptA As String = Encrypt(Trim(Me.txtHeaderA.Text), strUnlock)
-            Dim strdecryptB As String = Encrypt(Trim(Me.txtHeaderB.Text), strUnlock)
-            Dim strdecryptC As String = Encrypt(Trim(Me.txtHeaderC.Text), strUnlock)
-            Me.txtHeaderA.Text = strDecryptA
-            Me.txtHeaderB.Text = strdecryptB
-            Me.txtHeaderC.Text = strdecryptC
+            Dim strEncryptA As String = Encrypt(Trim(Me.txtHeaderA.Text), strUnlock)
+            Dim strEncryptB As String = Encrypt(Trim(Me.txtHeaderB.Text), strUnlock)
+            Dim strEncryptC As String = Encrypt(Trim(Me.txtHeaderC.Text), strUnlock)
+            Me.txtHeaderA.Text = strEncryptA
+            Me.txtHeaderB.Text = strEncryptB
+            Me.txtHeaderC.Text = strEncryptC
             Me.txtHeaderA.ReadOnly = True
             Me.txtHeaderB.ReadOnly = True
             Me.txtHeaderC.ReadOnly = True
@@ -120,8 +120,8 @@ Partial Public Class ComposeMailMessageForm
             btnReadOnceA.ForeColor = Color.White
             lblSectionA.Text = "Section A - Read Once Selected"
             strPlayFile = Application.StartupPath & "\Sounds\btnReadOnceAOn.mp3"
-            Dim thdOMG2 As New Threading.Thread(AddressOf playSound)
-            thdOMG2.Start()
+            Dim thdSound As New Threading.Thread(AddressOf playSound)
+            thdSound.Start()
         Else
             btnReadOnceA.StartColor = Color.Magenta
             btnReadOnceA.EndColor = Color.Blue
@@ -129,8 +129,8 @@ Partial Public Class ComposeMailMessageForm
             txtHeaderA.ForeColor = Color.Black
             lblSectionA.Text = "Section A"
             strPlayFile = Application.StartupPath & "\Sounds\btnReadOnceAOff.mp3"
-            Dim thdOMG2 As New Threading.Thread(AddressOf playSound)
-            thdOMG2.Start()
+            Dim thdSound As New Threading.Thread(AddressOf playSound)
+            thdSound.Start()
         End If
     End Sub
 
@@ -142,8 +142,8 @@ Partial Public Class ComposeMailMessageForm
             btnReadOnceB.ForeColor = Color.White
             lblSectionB.Text = "Section B - Read Once Selected"
             strPlayFile = Application.StartupPath & "\Sounds\btnReadOnceBOn.mp3"
-            Dim thdOMG2 As New Threading.Thread(AddressOf playSound)
-            thdOMG2.Start()
+            Dim thdSound As New Threading.Thread(AddressOf playSound)
+            thdSound.Start()
         Else
             btnReadOnceB.StartColor = Color.Magenta
             btnReadOnceB.EndColor = Color.Blue
@@ -151,8 +151,8 @@ Partial Public Class ComposeMailMessageForm
             txtHeaderB.ForeColor = Color.Black
             lblSectionB.Text = "Section B"
             strPlayFile = Application.StartupPath & "\Sounds\btnReadOnceBOff.mp3"
-            Dim thdOMG2 As New Threading.Thread(AddressOf playSound)
-            thdOMG2.Start()
+            Dim thdSound As New Threading.Thread(AddressOf playSound)
+            thdSound.Start()
         End If
     End Sub
 
@@ -164,8 +164,8 @@ Partial Public Class ComposeMailMessageForm
             btnReadOnceC.ForeColor = Color.White
             lblSectionC.Text = "Section C - Read Once Selected"
             strPlayFile = Application.StartupPath & "\Sounds\btnReadOnceCOn.mp3"
-            Dim thdOMG2 As New Threading.Thread(AddressOf playSound)
-            thdOMG2.Start()
+            Dim thdSound As New Threading.Thread(AddressOf playSound)
+            thdSound.Start()
         Else
             btnReadOnceC.StartColor = Color.Magenta
             btnReadOnceC.EndColor = Color.Blue
@@ -173,8 +173,8 @@ Partial Public Class ComposeMailMessageForm
             txtHeaderC.ForeColor = Color.Black
             lblSectionC.Text = "Section C"
             strPlayFile = Application.StartupPath & "\Sounds\btnReadOnceCOff.mp3"
-            Dim thdOMG2 As New Threading.Thread(AddressOf playSound)
-            thdOMG2.Start()
+            Dim thdSound As New Threading.Thread(AddressOf playSound)
+            thdSound.Start()
         End If
     End Sub
 
@@ -196,14 +196,14 @@ Partial Public Class ComposeMailMessageForm
             btnPostDestruct.EndColor = Color.Red
             btnPostDestruct.StartColor = Color.Black
             strPlayFile = Application.StartupPath & "\Sounds\btnPostDestructOn.mp3"
-            Dim thdOMG2 As New Threading.Thread(AddressOf playSound)
-            thdOMG2.Start()
+            Dim thdSound As New Threading.Thread(AddressOf playSound)
+            thdSound.Start()
         Else
             btnPostDestruct.StartColor = Color.Magenta
             btnPostDestruct.EndColor = Color.Blue
             strPlayFile = Application.StartupPath & "\Sounds\btnPostDestructOff.mp3"
-            Dim thdOMG2 As New Threading.Thread(AddressOf playSound)
-            thdOMG2.Start()
+            Dim thdSound As New Threading.Thread(AddressOf playSound)
+            thdSound.Start()
         End If
     End Sub
 
@@ -212,16 +212,16 @@ Partial Public Class ComposeMailMessageForm
             btnNoPhoto.EndColor = Color.Red
             btnNoPhoto.StartColor = Color.Black
             strPlayFile = Application.StartupPath & "\Sounds\btnNoPhotoOn.mp3"
-            Dim thdOMG2 As New Threading.Thread(AddressOf playSound)
-            thdOMG2.Start()
+            Dim thdSound As New Threading.Thread(AddressOf playSound)
+            thdSound.Start()
 
 
         Else
             btnNoPhoto.StartColor = Color.Magenta
             btnNoPhoto.EndColor = Color.Blue
             strPlayFile = Application.StartupPath & "\Sounds\btnNoPhotoOff.mp3"
-            Dim thdOMG2 As New Threading.Thread(AddressOf playSound)
-            thdOMG2.Start()
+            Dim thdSound As New Threading.Thread(AddressOf playSound)
+            thdSound.Start()
         End If
     End Sub
 
@@ -230,14 +230,14 @@ Partial Public Class ComposeMailMessageForm
             btnADWarning.EndColor = Color.Red
             btnADWarning.StartColor = Color.Black
             strPlayFile = Application.StartupPath & "\Sounds\btnPostDestructOn.mp3"
-            Dim thdOMG2 As New Threading.Thread(AddressOf playSound)
-            thdOMG2.Start()
+            Dim thdSound As New Threading.Thread(AddressOf playSound)
+            thdSound.Start()
         Else
             btnADWarning.StartColor = Color.Magenta
             btnADWarning.EndColor = Color.Blue
             strPlayFile = Application.StartupPath & "\Sounds\btnPostDestructOff.mp3"
-            Dim thdOMG2 As New Threading.Thread(AddressOf playSound)
-            thdOMG2.Start()
+            Dim thdSound As New Threading.Thread(AddressOf playSound)
+            thdSound.Start()
         End If
     End Sub
 
@@ -247,14 +247,14 @@ Partial Public Class ComposeMailMessageForm
             btnConfirmReceipt.EndColor = Color.Red
             btnConfirmReceipt.StartColor = Color.Black
             strPlayFile = Application.StartupPath & "\Sounds\btnConfirmReceiptOn.mp3"
-            Dim thdOMG2 As New Threading.Thread(AddressOf playSound)
-            thdOMG2.Start()
+            Dim thdSound As New Threading.Thread(AddressOf playSound)
+            thdSound.Start()
         Else
             btnConfirmReceipt.StartColor = Color.Magenta
             btnConfirmReceipt.EndColor = Color.Blue
             strPlayFile = Application.StartupPath & "\Sounds\btnConfirmReceiptOff.mp3"
-            Dim thdOMG2 As New Threading.Thread(AddressOf playSound)
-            thdOMG2.Start()
+            Dim thdSound As New Threading.Thread(AddressOf playSound)
+            thdSound.Start()
         End If
     End Sub
 
@@ -265,15 +265,15 @@ Partial Public Class ComposeMailMessageForm
             ' intNoForward mirrors the checkbox as 1 or 0.
             intNoForward = 1
             strPlayFile = Application.StartupPath & "\Sounds\btnNoForwardOn.mp3"
-            Dim thdOMG2 As New Threading.Thread(AddressOf playSound)
-            thdOMG2.Start()
+            Dim thdSound As New Threading.Thread(AddressOf playSound)
+            thdSound.Start()
         Else
             btnNoForward.StartColor = Color.Magenta
             btnNoForward.EndColor = Color.Blue
             intNoForward = 0
             strPlayFile = Application.StartupPath & "\Sounds\btnNoForwardOff.mp3"
-            Dim thdOMG2 As New Threading.Thread(AddressOf playSound)
-            thdOMG2.Start()
+            Dim thdSound As New Threading.Thread(AddressOf playSound)
+            thdSound.Start()
         End If
     End Sub
 
@@ -555,7 +555,7 @@ Partial Public Class ComposeMailMessageForm
         ' branch with an empty Folders object.
         Dim intCount As Integer = tvFolders.GetNodeCount(False) - 1
         If intCount < 0 Then
-            Dim intRedirect As DataSet = _
+            Dim dsResult As DataSet = _
             wsDORLAZA.UpdateFolders("SERVICE_KEY_PLACEHOLDER", strAcct, strUser, udFolders, 2)
         Else
             'add parent to database
@@ -565,14 +565,14 @@ Partial Public Class ComposeMailMessageForm
                     udFolders.intLocation = 0
                     udFolders.strParentFolder = tvFolders.Nodes(j).Text
                     udFolders.strFolderName = tvFolders.Nodes(j).Text
-                    Dim intRedirect As DataSet
+                    Dim dsResult As DataSet
                     ' The first root goes with mode 0 and every later root with mode 1, so the
                     ' order of the roots decides which one is sent with 0.
                     If j = 0 Then
-                        intRedirect = _
+                        dsResult = _
                         wsDORLAZA.UpdateFolders("SERVICE_KEY_PLACEHOLDER", strAcct, strUser, udFolders, 0)
                     Else
-                        intRedirect = _
+                        dsResult = _
                         wsDORLAZA.UpdateFolders("SERVICE_KEY_PLACEHOLDER", strAcct, strUser, udFolders, 1)
                     End If
                 Catch
@@ -587,7 +587,7 @@ Partial Public Class ComposeMailMessageForm
                             udFolders.intLocation = 1
                             udFolders.strParentFolder = ndSub.Parent.Text
                             udFolders.strFolderName = ndSub.Text
-                            Dim intRedirect As DataSet = wsDORLAZA.UpdateFolders("SERVICE_KEY_PLACEHOLDER", strAcct, strUser, udFolders, 1)
+                            Dim dsResult As DataSet = wsDORLAZA.UpdateFolders("SERVICE_KEY_PLACEHOLDER", strAcct, strUser, udFolders, 1)
 
                         End If
                     Catch
@@ -605,7 +605,7 @@ Partial Public Class ComposeMailMessageForm
         dFolders = wsDORLAZA.RetrieveFolders("SERVICE_KEY_PLACEHOLDER", strAcct, strUser)
         dgFolders.DataSource = dFolders
         dgFolders.DataMember = "Folders"
-        Dim strPrntFolder As New TreeNode
+        Dim ndParent As New TreeNode
         ' The loop has no row count. It ends when reading past the last grid row throws and i is
         ' set to -1.
         While i >= 0
@@ -616,13 +616,13 @@ Partial Public Class ComposeMailMessageForm
                 If dgFolders(i, 2) = 0 Then
                     tvFolders.Nodes.Add(dgFolders(i, 0))
                 Else
-                    strPrntFolder.Text = dgFolders(i, 1)
+                    ndParent.Text = dgFolders(i, 1)
                     ' A child attaches only to a root already added with a matching name. A child
                     ' row that comes before its parent's row is dropped. Indexes past the root
                     ' count throw and are skipped.
                     For j As Integer = 0 To dFolders.Tables(0).Rows.Count - 1
                         Try
-                            If tvFolders.Nodes(j).Text = strPrntFolder.Text Then
+                            If tvFolders.Nodes(j).Text = ndParent.Text Then
                                 tvFolders.Nodes(j).Nodes.Add(dgFolders(i, 0))
                             End If
                         Catch
