@@ -186,7 +186,7 @@ Public Class MailInbox
 
     End Sub
     Private Sub btnRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRead.Click
-        Dim rc As Integer = 1
+        Dim intFormNumber As Integer = 1
         Dim intError As Integer
         Dim wsemail As New wsEmail.DORLAZAWebService
         Dim i As Integer
@@ -194,8 +194,8 @@ Public Class MailInbox
         For i = 0 To lstFrom.Items.Count - 1
 
             If lstFrom.GetItemCheckState(i) = CheckState.Checked Then
-                ReadMail(i, rc)
-                rc = rc + 1
+                ReadMail(i, intFormNumber)
+                intFormNumber = intFormNumber + 1
                 intError = intError + 1
             End If
         Next
@@ -483,11 +483,11 @@ Public Class MailInbox
     End Sub
 
     Private Sub lstFrom_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstFrom.DoubleClick
-        Dim rc As Integer = 1
+        Dim intFormNumber As Integer = 1
         If lstFrom.SelectedIndex < 0 Then
             Exit Sub
         End If
-        ReadMail(lstFrom.SelectedIndex, rc)
+        ReadMail(lstFrom.SelectedIndex, intFormNumber)
     End Sub
     Function ReadMail(ByVal intIndex As Integer, ByVal intFormNumber As Integer) As Boolean
         Dim readEmail As New ComposeMailMessageForm

@@ -94,8 +94,8 @@ Namespace WelreLix
         Private Sub StatusForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
             Dim intCheck As Integer
             Dim intAll As Integer
-            Dim ts As New wsEmail.DORLAZAWebService
-            Dim strReturn As String = ts.GetVersion("WEB_SERVICE_KEY")
+            Dim wsDORLAZA As New wsEmail.DORLAZAWebService
+            Dim strReturn As String = wsDORLAZA.GetVersion("WEB_SERVICE_KEY")
             Dim strTerror As String
             strUser = strUser.ToLower
             TimerCheckUpDown.Enabled = True
@@ -104,10 +104,10 @@ Namespace WelreLix
             Dim x As Integer = presentationArea.Left + presentationArea.Width - Me.Width
             Dim y As Integer = presentationArea.Top + presentationArea.Height - Me.Height
             Me.Location = New Point(x, 0)
-            intCheck = ts.RetrieveMailBoxCounts("WEB_SERVICE_KEY", strAcct, strUser, 0)
+            intCheck = wsDORLAZA.RetrieveMailBoxCounts("WEB_SERVICE_KEY", strAcct, strUser, 0)
             intKeepNew = intCheck
             Connect()
-            strTerror = ts.RetrieveTerrorAlert("WEB_SERVICE_KEY")
+            strTerror = wsDORLAZA.RetrieveTerrorAlert("WEB_SERVICE_KEY")
             Select Case Trim(strTerror.ToLower)
                 Case "low"
                     lblTerror.BackColor = Color.Green
@@ -125,7 +125,7 @@ Namespace WelreLix
                     lblTerror.BackColor = Color.Red
                     lblTerror.Text = "SEVERE RISK"
             End Select
-            intAll = ts.RetrieveMailBoxCounts("WEB_SERVICE_KEY", strAcct, strUser, 1)
+            intAll = wsDORLAZA.RetrieveMailBoxCounts("WEB_SERVICE_KEY", strAcct, strUser, 1)
             lblInbox.Text = intCheck
             lblTotal.Text = intAll
             If intFirstLoad = 0 Then
@@ -145,11 +145,11 @@ Namespace WelreLix
                 Select Case dlgreturn
                     Case DialogResult.Yes
                         Dim strErr As String
-                        Dim eval As Integer
+                        Dim intError As Integer
                         Try
                             Dim length As Integer
                             intUpdate = 1
-                            length = ts.RetrieveDebugFileSize("WEB_SERVICE_KEY", 2)
+                            length = wsDORLAZA.RetrieveDebugFileSize("WEB_SERVICE_KEY", 2)
                             NotifyIcon1.Visible = False
                             bytesToTransfer = length
                             lblStatus.Visible = True
@@ -161,7 +161,7 @@ Namespace WelreLix
                             OpenConnection("", 2)
                         Catch ex As Exception
                             strErr = ex.Message
-                            eval = 1
+                            intError = 1
                         End Try
                     Case Else
                         MessageBox.Show("Program terminated until update complete...", "SelbeRen Message", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -247,12 +247,12 @@ Namespace WelreLix
             End If
             If intCheckComplete = 0 Then
                 strPlayFile = Application.StartupPath & "\Sounds\Welcome3.mp3"
-                Dim t1 As New Thread(AddressOf playSound)
-                t1.Start()
+                Dim thdSound As New Thread(AddressOf playSound)
+                thdSound.Start()
                 timerCheckMail.Interval = 20000
                 intCheckComplete = 1
             End If
-            Dim ts As New wsEmail.DORLAZAWebService
+            Dim wsDORLAZA As New wsEmail.DORLAZAWebService
             Dim arrUploadFiles() As String
             Dim intQty As Integer
             Try
@@ -262,7 +262,7 @@ Namespace WelreLix
             Catch
                 lblOutbox.Text = "0"
             End Try
-            Dim strTerror As String = ts.RetrieveTerrorAlert("WEB_SERVICE_KEY")
+            Dim strTerror As String = wsDORLAZA.RetrieveTerrorAlert("WEB_SERVICE_KEY")
             Select Case Trim(strTerror.ToLower)
                 Case "low"
                     lblTerror.BackColor = Color.Green
@@ -280,16 +280,16 @@ Namespace WelreLix
                     lblTerror.BackColor = Color.Red
                     lblTerror.Text = "SEVERE RISK"
             End Select
-            intCheck = ts.RetrieveMailBoxCounts("WEB_SERVICE_KEY", strAcct, strUser, 0)
-            intAll = ts.RetrieveMailBoxCounts("WEB_SERVICE_KEY", strAcct, strUser, 1)
+            intCheck = wsDORLAZA.RetrieveMailBoxCounts("WEB_SERVICE_KEY", strAcct, strUser, 0)
+            intAll = wsDORLAZA.RetrieveMailBoxCounts("WEB_SERVICE_KEY", strAcct, strUser, 1)
             lblInbox.Text = intCheck
             lblTotal.Text = intAll
 
             If intCheck > intKeepNew Then
                 Me.Opacity = 100
                 strPlayFile = Application.StartupPath & "\Sounds\NewMail.wmv"
-                Dim t2 As New Thread(AddressOf playSound)
-                t2.Start()
+                Dim thdSound As New Thread(AddressOf playSound)
+                thdSound.Start()
 
             End If
             intKeepNew = intCheck
@@ -367,8 +367,8 @@ Namespace WelreLix
                     Exit Sub
                 End If
             Catch ex As Exception
-                Dim e As String = ex.Message
-                Dim eval As Integer = 1
+                Dim strError As String = ex.Message
+                Dim intError As Integer = 1
             End Try
             Select Case intTransfer
                 Case 0
@@ -473,8 +473,8 @@ Namespace WelreLix
                 If intDownloadAttachments > 0 Then
                     Dim intFileID As Integer
                     Dim strFileIn As String
-                    Dim ts As New wsEmail.DORLAZAWebService
-                    intFileID = ts.RetrieveUploadMaster("WEB_SERVICE_KEY", strAcct, strUser)
+                    Dim wsDORLAZA As New wsEmail.DORLAZAWebService
+                    intFileID = wsDORLAZA.RetrieveUploadMaster("WEB_SERVICE_KEY", strAcct, strUser)
                     strFileIn = Trim(intFileID.ToString) & ".dll"
                     theFtpClient.RemoteFile.BeginDownload("PendingUploads\" & strFileIn, "PendingDownloads\" & strFileIn)
                     intDownloadAttachments = 0
@@ -540,7 +540,7 @@ Namespace WelreLix
 
             Dim strErr As String
             Dim strFileName As String
-            Dim ts As wsEmail.DORLAZAWebService
+            Dim wsDORLAZA As wsEmail.DORLAZAWebService
             Dim arrUploadFiles() As String
             Try
                 theFtpClient.RemoteFile.EndUpload(e.AsyncResult)
@@ -563,8 +563,8 @@ Namespace WelreLix
 
                         strFileName = arrUploadFiles(0).ToString.Substring((arrUploadFiles(0).ToString.LastIndexOfAny("\/".ToCharArray())) + 1)
                         strFileName = strFileName.Substring(0, strFileName.LastIndexOf("."))
-                        ts = New wsEmail.DORLAZAWebService
-                        ts.UpdateFileStatus(("WEB_SERVICE_KEY"), strFileName, 0, 1, 0)
+                        wsDORLAZA = New wsEmail.DORLAZAWebService
+                        wsDORLAZA.UpdateFileStatus(("WEB_SERVICE_KEY"), strFileName, 0, 1, 0)
                         System.IO.File.Delete(arrUploadFiles(0))
 
                         intSendFileList = 1
@@ -599,7 +599,7 @@ Namespace WelreLix
                 Dim strConnErr As String = ex.Message
                 Return
             End Try
-            Dim ts As wsEmail.DORLAZAWebService
+            Dim wsDORLAZA As wsEmail.DORLAZAWebService
             Dim strErr As String
             Dim strFileIn As String
             Dim intFileID As Integer
@@ -609,8 +609,8 @@ Namespace WelreLix
 
                 If intUpdate = 0 Then
 
-                    ts = New wsEmail.DORLAZAWebService
-                    intFileID = ts.RetrieveUploadMaster("WEB_SERVICE_KEY", strAcct, strUser)
+                    wsDORLAZA = New wsEmail.DORLAZAWebService
+                    intFileID = wsDORLAZA.RetrieveUploadMaster("WEB_SERVICE_KEY", strAcct, strUser)
                     strFileIn = Trim(intFileID.ToString) & ".dll"
                     GetFileContents2(Application.StartupPath & "\PendingDownloads\" & strFileIn)
 
@@ -628,11 +628,11 @@ Namespace WelreLix
                 Else
                     Dim arrUploadFiles() As String
                     If intonce = 0 Then
-                        ts = New wsEmail.DORLAZAWebService
+                        wsDORLAZA = New wsEmail.DORLAZAWebService
                         arrUploadFiles = Directory.GetFiles(Application.StartupPath & "\pendingdownloads\")
-                        intFileID = ts.RetrieveUploadMaster("WEB_SERVICE_KEY", strAcct, strUser)
+                        intFileID = wsDORLAZA.RetrieveUploadMaster("WEB_SERVICE_KEY", strAcct, strUser)
                         strFileIn = Trim(intFileID.ToString) & ".dll"
-                        ts.UpdateFileStatus(("WEB_SERVICE_KEY"), intFileID, 0, 0, 1)
+                        wsDORLAZA.UpdateFileStatus(("WEB_SERVICE_KEY"), intFileID, 0, 0, 1)
 
                         System.IO.File.Delete(arrUploadFiles(0))
 
@@ -800,8 +800,8 @@ Namespace WelreLix
                 Else
                     Dim cmmf As New ComposeMailMessageForm
                     Dim windowPos As Point
-                    Dim tsInfo As New wsEmail.DORLAZAWebService
-                    Dim strIDCompany As String = tsInfo.RetrieveCompanyID("WEB_SERVICE_KEY", strAcct)
+                    Dim wsDORLAZA As New wsEmail.DORLAZAWebService
+                    Dim strIDCompany As String = wsDORLAZA.RetrieveCompanyID("WEB_SERVICE_KEY", strAcct)
                     cmmf.strAcct = strAcct
                     cmmf.intReply = 0
                     cmmf.StartPosition = FormStartPosition.CenterScreen
@@ -825,9 +825,9 @@ Namespace WelreLix
         End Sub
 
         Private Sub InboxToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InboxToolStripMenuItem.Click
-            Dim ts As New wsEmail.DORLAZAWebService
-            Dim strIDCompany As String = ts.RetrieveCompanyID("WEB_SERVICE_KEY", strAcct)
-            Dim ds As DataSet = ts.RetrieveMail("WEB_SERVICE_KEY", strAcct, strUser, 0)
+            Dim wsDORLAZA As New wsEmail.DORLAZAWebService
+            Dim strIDCompany As String = wsDORLAZA.RetrieveCompanyID("WEB_SERVICE_KEY", strAcct)
+            Dim ds As DataSet = wsDORLAZA.RetrieveMail("WEB_SERVICE_KEY", strAcct, strUser, 0)
 
             If ds.Tables.Count = 0 Then
                 MessageBox.Show("You have no New Messages!", "SelbeRen Program Message", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -837,18 +837,18 @@ Namespace WelreLix
                     Exit Sub
                 End If
                 If frmInbox Is Nothing Then
-                    Dim m As New MailInbox
-                    m.strAcct = strAcct
-                    m.strUser = strUser
-                    m.strPassword = strPassword
-                    m.strCompanyID = strIDCompany
-                    m.frmPassed = Me
-                    m.frmStatus = Me
-                    m.frmPassed2 = frmPassed
-                    m.Show()
+                    Dim frmMailInbox As New MailInbox
+                    frmMailInbox.strAcct = strAcct
+                    frmMailInbox.strUser = strUser
+                    frmMailInbox.strPassword = strPassword
+                    frmMailInbox.strCompanyID = strIDCompany
+                    frmMailInbox.frmPassed = Me
+                    frmMailInbox.frmStatus = Me
+                    frmMailInbox.frmPassed2 = frmPassed
+                    frmMailInbox.Show()
                     Dim windowPos As New Point
-                    windowPos.X = m.Location.X + ((m.Width - Me.Width) / 2)
-                    windowPos.Y = m.Location.Y
+                    windowPos.X = frmMailInbox.Location.X + ((frmMailInbox.Width - Me.Width) / 2)
+                    windowPos.Y = frmMailInbox.Location.Y
                     Me.Location = windowPos
                     frmPassed.Hide()
                 End If
@@ -860,34 +860,34 @@ Namespace WelreLix
                 If frmPassed.Visible = False Then
                     Exit Sub
                 End If
-                Dim s As New ComposeMailMessageForm
-                Dim ts As New wsEmail.DORLAZAWebService
-                Dim strIDCompany As String = ts.RetrieveCompanyID("WEB_SERVICE_KEY", strAcct)
-                s.strAcct = strAcct
-                s.StartPosition = FormStartPosition.CenterScreen
-                s.strUser = strUser.ToLower
-                s.txtFrom.Text = strUser.ToLower
-                s.frmPassed = Me
-                s.frmPassed2 = frmPassed
-                s.intReply = 0
+                Dim frmNewMail As New ComposeMailMessageForm
+                Dim wsDORLAZA As New wsEmail.DORLAZAWebService
+                Dim strIDCompany As String = wsDORLAZA.RetrieveCompanyID("WEB_SERVICE_KEY", strAcct)
+                frmNewMail.strAcct = strAcct
+                frmNewMail.StartPosition = FormStartPosition.CenterScreen
+                frmNewMail.strUser = strUser.ToLower
+                frmNewMail.txtFrom.Text = strUser.ToLower
+                frmNewMail.frmPassed = Me
+                frmNewMail.frmPassed2 = frmPassed
+                frmNewMail.intReply = 0
                 frmPassed.Visible = False
                 Dim windowPos As New Point
-                windowPos.X = s.Location.X + 23
-                windowPos.Y = s.Location.Y + 83
+                windowPos.X = frmNewMail.Location.X + 23
+                windowPos.Y = frmNewMail.Location.Y + 83
                 Me.Location = windowPos
                 Me.BringToFront()
-                s.frmStatus = Me
-                s.strPassword = strPassword
-                s.strIDCompany = strIDCompany
-                s.Show()
-                s.frmStatus = Me
+                frmNewMail.frmStatus = Me
+                frmNewMail.strPassword = strPassword
+                frmNewMail.strIDCompany = strIDCompany
+                frmNewMail.Show()
+                frmNewMail.frmStatus = Me
             End If
         End Sub
 
         Private Sub btnInbox_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInbox.Click
-            Dim ts As New wsEmail.DORLAZAWebService
-            Dim strIDCompany As String = ts.RetrieveCompanyID("WEB_SERVICE_KEY", strAcct)
-            Dim ds As DataSet = ts.RetrieveMail("WEB_SERVICE_KEY", strAcct, strUser, 0)
+            Dim wsDORLAZA As New wsEmail.DORLAZAWebService
+            Dim strIDCompany As String = wsDORLAZA.RetrieveCompanyID("WEB_SERVICE_KEY", strAcct)
+            Dim ds As DataSet = wsDORLAZA.RetrieveMail("WEB_SERVICE_KEY", strAcct, strUser, 0)
             If ds.Tables.Count = 0 Then
                 MessageBox.Show("You have no New Messages!", "SelbeRen Program Message", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
@@ -896,14 +896,14 @@ Namespace WelreLix
                     Exit Sub
                 End If
                 If frmInbox Is Nothing Then
-                    Dim m As New MailInbox
-                    m.strAcct = strAcct
-                    m.strUser = strUser
-                    m.strPassword = strPassword
-                    m.strCompanyID = strIDCompany
-                    m.frmPassed = Me
-                    m.frmPassed2 = frmPassed
-                    m.Show()
+                    Dim frmMailInbox As New MailInbox
+                    frmMailInbox.strAcct = strAcct
+                    frmMailInbox.strUser = strUser
+                    frmMailInbox.strPassword = strPassword
+                    frmMailInbox.strCompanyID = strIDCompany
+                    frmMailInbox.frmPassed = Me
+                    frmMailInbox.frmPassed2 = frmPassed
+                    frmMailInbox.Show()
                     frmPassed.Hide()
 
                 End If
