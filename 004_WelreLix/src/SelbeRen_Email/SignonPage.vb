@@ -77,7 +77,7 @@ Public Class SignonPage
         End If
 
         Dim strDir As String
-        Dim strBeforeDirect As String
+        Dim strSavedData As String
         Dim strAcct As String
         Dim strUser As String
         Dim strPassword As String
@@ -86,31 +86,31 @@ Public Class SignonPage
         Dim bFileExist As Boolean = File.Exists(Application.StartupPath & "\" & "DORLAZAData.dll")
         If bFileExist = True Then
             Dim intCtr1 As Integer = 0
-            strBeforeDirect = GetFileContents(Application.StartupPath & "\" & "DORLAZAData.dll")
-            Dim strSaveInfo As Array = strBeforeDirect.Split(vbCrLf)
+            strSavedData = GetFileContents(Application.StartupPath & "\" & "DORLAZAData.dll")
+            Dim strSaveInfo As Array = strSavedData.Split(vbCrLf)
             For Each strDir In strSaveInfo
-                strBeforeDirect = strSaveInfo(intCtr1)
-                strBeforeDirect = Trim(strBeforeDirect)
+                strSavedData = strSaveInfo(intCtr1)
+                strSavedData = Trim(strSavedData)
                 Dim str As String = ""
 
-                If intCtr1 < strBeforeDirect.Length Then
-                    str = strBeforeDirect.Substring(intCtr1, 1)
+                If intCtr1 < strSavedData.Length Then
+                    str = strSavedData.Substring(intCtr1, 1)
                 End If
 
                 If str = "A" Then
-                    strAcct = Decrypt((strBeforeDirect.Substring(5)), "YOUR_ENCRYPTION_KEY")
+                    strAcct = Decrypt((strSavedData.Substring(5)), "YOUR_ENCRYPTION_KEY")
                     txtAcct.Text = strAcct
                     cbSaveAcct.Checked = True
                 ElseIf str = "U" Then
-                    strUser = Decrypt((strBeforeDirect.Substring(5)), "YOUR_ENCRYPTION_KEY")
+                    strUser = Decrypt((strSavedData.Substring(5)), "YOUR_ENCRYPTION_KEY")
                     txtUser.Text = strUser
                     cbSaveUserID.Checked = True
                 ElseIf str = "a" Then
-                    strPassword = Decrypt((strBeforeDirect.Substring(9)), "YOUR_ENCRYPTION_KEY")
+                    strPassword = Decrypt((strSavedData.Substring(9)), "YOUR_ENCRYPTION_KEY")
                     txtPassword.Text = strPassword
                     cbSavePassword.Checked = True
                 ElseIf str = "P" Then
-                    strPassword = Decrypt((strBeforeDirect.Substring(9)), "YOUR_ENCRYPTION_KEY")
+                    strPassword = Decrypt((strSavedData.Substring(9)), "YOUR_ENCRYPTION_KEY")
                     txtPassword.Text = strPassword
                     cbSavePassword.Checked = True
                 End If
@@ -130,14 +130,14 @@ Public Class SignonPage
         Dim blnSuccess As Boolean
         Dim ws As New wsEmail.DORLAZAWebService
         Dim blnLogin As Boolean = ws.VerifyLogin("YOUR_SERVICE_KEY", strAcct, strUser, strPassword)
-        Dim strFileName As String = ""
+        Dim strAcctID As String = ""
         Dim strUserID As String = ""
 
         Dim strPasswrd As String = ""
         Dim intCtr As Integer = 0
         If blnLogin = True Then
             If cbSaveAcct.Checked = True Then
-                strFileName = Encrypt(txtAcct.Text, "YOUR_ENCRYPTION_KEY")
+                strAcctID = Encrypt(txtAcct.Text, "YOUR_ENCRYPTION_KEY")
                 intCtr = intCtr + 1
             End If
             If cbSaveUserID.Checked = True Then
@@ -149,9 +149,9 @@ Public Class SignonPage
                 intCtr = intCtr + 1
             End If
             Dim strDataName As String = ""
-            If Trim(strFileName) = "" Then
+            If Trim(strAcctID) = "" Then
             Else
-                strDataName = "Acct " & strFileName & vbCrLf
+                strDataName = "Acct " & strAcctID & vbCrLf
             End If
             If Trim(strUserID) = "" Then
             Else

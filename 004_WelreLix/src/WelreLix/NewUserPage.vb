@@ -227,7 +227,7 @@ Public Class NewUserPage
         dsUsers = wsAddresses.RetrieveUsers(strAcctID, strAcct, strUser, strPassword, 1)
         dgUsers.DataSource = dsUsers
         dgUsers.DataMember = "Users"
-        Dim intGreen As Integer
+        Dim intResult As Integer
 
         For i = 0 To dsUsers.Tables(0).Rows.Count - 1
             cbUsers.Items.Add(dgUsers.Item(i, 0) & " (" & Trim(dgUsers.Item(i, 1)) & ")")
@@ -236,7 +236,7 @@ Public Class NewUserPage
         cbUsers.Sorted = True
         cbUsers.SelectedIndex = 0
         cbUsers.Enabled = True
-        Return intGreen
+        Return intResult
     End Function
 
     Private Sub cbUsers_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbUsers.SelectedIndexChanged
