@@ -33,8 +33,7 @@ Public Class MailInbox
         Dim i, y As Integer
         Dim ds As New DataSet
         Dim wsemail As New wsEmail.DORLAZAWebService
-        Dim rc As Boolean
-        Dim a, g, Status As String
+        Dim Status As String
         Dim n, x As Integer
         Dim test, Permission, subject As String
         Dim intPermission As Integer
